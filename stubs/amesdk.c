@@ -1,10 +1,629 @@
 /* Plain stand-in for the capture SDK's native library, AMESDK.DLL (32-bit addresses, for 003) and
- * AMESDK.X64.DLL (built with -DADDR64, for 001). It is not the real library: it exists so that the
- * parts' declarations can run under Mono, as ../shared/STANDINS.md describes. */
+ * AMESDK.X64.DLL (built with -DADDR64, for 001). It is not the real library and drives no device: it
+ * exists so that the parts' declarations can run under Mono, as ../shared/STANDINS.md describes.
+ * Every entry point has the parameter list of the parts' declaration; the decorated ones are mapped
+ * to the plain names below by stubs/AMESDKNET.dll.config and stubs/AMESDKNETX64.dll.config. */
+#define _GNU_SOURCE
 #include "pixels.h"
+#include <math.h>
+#include <pthread.h>
+#include <stdio.h>
+#include <stdlib.h>
+#include <string.h>
+#include <time.h>
 
 #ifdef ADDR64
 typedef uint64_t ADDR;
 #else
 typedef uint32_t ADDR;
 #endif
+#define API __attribute__((visibility("default")))
+#define A(p) ((ADDR)(uintptr_t)(p))
+#define P(a) ((uint8_t *)(uintptr_t)(a))
+
+typedef uint32_t (*buffer_cb)(double sample_time, ADDR buffer, uint32_t len, uint32_t key_frame, ADDR user);
+
+/* Settings kept per handle, sub-channel and property number. */
+enum { K_DEINTERLACE = 1, K_MIRROR_H, K_MIRROR_V, K_CROP_X, K_CROP_Y, K_CROP_W, K_CROP_H, K_DOUBLE_FPS,
+       K_DOWNSAMPLE, K_SOUND, K_VOLUME, K_ZOOM_LEFT, K_ZOOM_TOP, K_ZOOM_RATE, K_CAMERA, K_PROCAMP,
+       K_COMPRESSION, K_CUSTOM, K_CUSTOM_EX, K_DI_METHOD };
+typedef struct { uint32_t kind, sub, prop; double value; uint8_t *bytes; uint32_t nbytes; } prop_t;
+
+typedef struct {
+    ADDR window, user;
+    buffer_cb cb;
+    uint32_t overlay, enhanced, aspect;
+    uint8_t *frame;         /* the last frame made for this slot */
+    size_t frame_len;
+} slot_t;
+
+typedef struct {
+    uint32_t cs, w, h, bits;
+    double fps;
+    uint32_t profile, level, entropy, mode, bitrate, quality, gop, interlace, bframes, slices, layers,
+             scenecut, mbbrc, extbrc, minqp, maxqp, vbvmax, vbvbuf, cbrvar, aspect, complexity;
+} venc_t;
+
+typedef struct dev {
+    uint32_t handle;
+    char name[1024];
+    uint32_t num, type;
+    slot_t slot[5];
+    uint32_t v_cs, v_w, v_h, v_bits;
+    double v_fps;
+    uint32_t a_ch, a_bits, a_rate;
+    venc_t venc;
+    uint32_t ae_ch, ae_bits, ae_rate, ae_bitrate;
+    uint32_t standard, input, bandwidth, mode, frequency;
+    prop_t *props;
+    int nprops;
+    int running, stop_request;
+    pthread_t thread;
+    uint64_t frame_no;
+} device_t;
+
+#define MAX_DEV 256
+static device_t *g_dev[MAX_DEV];
+static uint32_t g_next_handle = 1;
+static int g_full_range;
+static pthread_mutex_t g_lock;
+
+__attribute__((constructor)) static void init_lock(void)
+{
+    pthread_mutexattr_t a;
+    pthread_mutexattr_init(&a);
+    pthread_mutexattr_settype(&a, PTHREAD_MUTEX_RECURSIVE);
+    pthread_mutex_init(&g_lock, &a);
+}
+
+static device_t *dev_get(uint32_t h)
+{
+    for (int i = 0; h && i < MAX_DEV; i++)
+        if (g_dev[i] && g_dev[i]->handle == h) return g_dev[i];
+    return NULL;
+}
+
+#define LOCK() pthread_mutex_lock(&g_lock)
+#define UNLOCK() pthread_mutex_unlock(&g_lock)
+#define LEAVE(rs) do { uint32_t r_ = (rs); UNLOCK(); return r_; } while (0)
+#define ENTER(h) LOCK(); device_t *d = dev_get(h); if (!d) LEAVE(RS_INVALID_DEVICE)
+
+static prop_t *prop_find(device_t *d, uint32_t kind, uint32_t sub, uint32_t prop, int create)
+{
+    for (int i = 0; i < d->nprops; i++)
+        if (d->props[i].kind == kind && d->props[i].sub == sub && d->props[i].prop == prop) return &d->props[i];
+    if (!create) return NULL;
+    prop_t *grown = realloc(d->props, (d->nprops + 1) * sizeof(prop_t));
+    if (!grown) return NULL;
+    d->props = grown;
+    prop_t *p = &d->props[d->nprops++];
+    memset(p, 0, sizeof *p);
+    p->kind = kind; p->sub = sub; p->prop = prop;
+    return p;
+}
+
+static double pget(device_t *d, uint32_t kind, uint32_t sub, uint32_t prop)
+{
+    prop_t *p = prop_find(d, kind, sub, prop, 0);
+    return p ? p->value : 0;
+}
+
+static uint32_t pset(device_t *d, uint32_t kind, uint32_t sub, uint32_t prop, double value)
+{
+    prop_t *p = prop_find(d, kind, sub, prop, 1);
+    if (!p) return RS_GENERAL;
+    p->value = value;
+    return RS_OK;
+}
+
+/* ---- A1: devices ---- */
+
+/* The i-th name of a ';'-separated environment list; returns the count when i < 0. */
+static int env_name(const char *var, int i, char *out, size_t cap)
+{
+    const char *s = getenv(var);
+    int n = 0;
+    while (s && *s) {
+        const char *e = strchr(s, ';');
+        size_t len = e ? (size_t)(e - s) : strlen(s);
+        if (len) {
+            if (n == i) { snprintf(out, cap, "%.*s", (int)len, s); return n; }
+            n++;
+        }
+        s = e ? e + 1 : NULL;
+    }
+    return i < 0 ? n : -1;
+}
+
+API uint32_t AMESDK_SET_SYSTEM_CONFIGURATION(uint32_t range)
+{
+    g_full_range = range != 0;
+    return RS_OK;
+}
+
+static char *g_device_list;
+
+static uint32_t enumerate(ADDR *video, uint32_t *video_size, ADDR *venc, uint32_t *venc_size, ADDR *audio,
+                          uint32_t *audio_size, ADDR *aenc, uint32_t *aenc_size)
+{
+    char name[1024];
+    int n = env_name("AMESDK_DEVICES", -1, NULL, 0);
+    size_t len = 1;
+    for (int i = 0; i < n; i++) { env_name("AMESDK_DEVICES", i, name, sizeof name); len += strlen(name) + 1; }
+    LOCK();
+    low_free(g_device_list);
+    char *list = g_device_list = low_alloc(len), *p = list;
+    for (int i = 0; list && i < n; i++) {
+        env_name("AMESDK_DEVICES", i, name, sizeof name);
+        p = stpcpy(p, name) + 1;
+    }
+    UNLOCK();
+    if (!list) return RS_GENERAL;
+    *video = *audio = n ? A(list) : 0;
+    *video_size = *audio_size = n;
+    *venc = *aenc = 0;
+    *venc_size = *aenc_size = 0;
+    return RS_OK;
+}
+
+API uint32_t AMESDK_CAPTURE_DEVICE_NAME_ENUMERATION(ADDR *video, uint32_t *video_size, ADDR *venc, uint32_t *venc_size,
+                                                    ADDR *audio, uint32_t *audio_size, ADDR *aenc, uint32_t *aenc_size)
+{
+    return enumerate(video, video_size, venc, venc_size, audio, audio_size, aenc, aenc_size);
+}
+
+API uint32_t AMESDK_CAPTURE_DEVICE_ENUMERATION(ADDR *video, uint32_t *video_size, ADDR *venc, uint32_t *venc_size,
+                                               ADDR *audio, uint32_t *audio_size, ADDR *aenc, uint32_t *aenc_size)
+{
+    return enumerate(video, video_size, venc, venc_size, audio, audio_size, aenc, aenc_size);
+}
+
+static int g_soundcard_next;
+static char *g_soundcard_name;
+
+API uint32_t AMESDK_SOUNDCARD_ENUMERATION(char **name, uint32_t next)
+{
+    char found[1024];
+    LOCK();
+    if (!next) g_soundcard_next = 0;
+    if (env_name("AMESDK_SOUNDCARDS", g_soundcard_next, found, sizeof found) < 0) LEAVE(RS_GENERAL);
+    g_soundcard_next++;
+    low_free(g_soundcard_name);
+    g_soundcard_name = low_alloc(strlen(found) + 1);
+    if (!g_soundcard_name) LEAVE(RS_GENERAL);
+    strcpy(g_soundcard_name, found);
+    if (name) *name = g_soundcard_name;
+    LEAVE(RS_OK);
+}
+
+/* ---- A2: capture ---- */
+
+static uint32_t create(const char *name, uint32_t num, uint32_t type, const slot_t *slots)
+{
+    if (!name || !*name) return 0;
+    LOCK();
+    int i = 0;
+    while (i < MAX_DEV && g_dev[i]) i++;
+    device_t *d = i < MAX_DEV ? calloc(1, sizeof(device_t)) : NULL;
+    if (!d) LEAVE(0);
+    g_dev[i] = d;
+    d->handle = g_next_handle++;
+    snprintf(d->name, sizeof d->name, "%s", name);
+    d->num = num; d->type = type;
+    memcpy(d->slot, slots, sizeof d->slot);
+    d->v_cs = CS_YUY2; d->v_w = 640; d->v_h = 480; d->v_bits = 16; d->v_fps = 30;
+    d->a_ch = 2; d->a_bits = 16; d->a_rate = 48000;
+    d->standard = 1;   /* NTSC_M */
+    LEAVE(d->handle);
+}
+
+#define SLOT(x) { .window = hDisplayWindow_##x, .cb = pBufferCB_##x, .user = pUserData_##x }
+#define SLOT_EX(x) { .window = hDisplayWindow_##x, .cb = pBufferCB_##x, .overlay = bIsAllowOverlayRenderer_##x, \
+                     .enhanced = bIsEnableEnhancedVideoRenderer_##x, .aspect = bIsMaintainAspectRatio_##x, .user = pUserData_##x }
+
+API uint32_t AMESDK_CREATE(const char *name, uint32_t num, uint32_t type,
+                           ADDR hDisplayWindow_A, buffer_cb pBufferCB_A, ADDR pUserData_A,
+                           ADDR hDisplayWindow_B, buffer_cb pBufferCB_B, ADDR pUserData_B,
+                           ADDR hDisplayWindow_C, buffer_cb pBufferCB_C, ADDR pUserData_C,
+                           ADDR hDisplayWindow_D, buffer_cb pBufferCB_D, ADDR pUserData_D)
+{
+    slot_t slots[5] = { SLOT(A), SLOT(B), SLOT(C), SLOT(D) };
+    return create(name, num, type, slots);
+}
+
+API uint32_t AMESDK_CREATE_EX(const char *name, uint32_t num, uint32_t type,
+    ADDR hDisplayWindow_A, buffer_cb pBufferCB_A, uint32_t bIsAllowOverlayRenderer_A, uint32_t bIsEnableEnhancedVideoRenderer_A, uint32_t bIsMaintainAspectRatio_A, ADDR pUserData_A,
+    ADDR hDisplayWindow_B, buffer_cb pBufferCB_B, uint32_t bIsAllowOverlayRenderer_B, uint32_t bIsEnableEnhancedVideoRenderer_B, uint32_t bIsMaintainAspectRatio_B, ADDR pUserData_B,
+    ADDR hDisplayWindow_C, buffer_cb pBufferCB_C, uint32_t bIsAllowOverlayRenderer_C, uint32_t bIsEnableEnhancedVideoRenderer_C, uint32_t bIsMaintainAspectRatio_C, ADDR pUserData_C,
+    ADDR hDisplayWindow_D, buffer_cb pBufferCB_D, uint32_t bIsAllowOverlayRenderer_D, uint32_t bIsEnableEnhancedVideoRenderer_D, uint32_t bIsMaintainAspectRatio_D, ADDR pUserData_D,
+    ADDR hDisplayWindow_E, buffer_cb pBufferCB_E, uint32_t bIsAllowOverlayRenderer_E, uint32_t bIsEnableEnhancedVideoRenderer_E, uint32_t bIsMaintainAspectRatio_E, ADDR pUserData_E)
+{
+    slot_t slots[5] = { SLOT_EX(A), SLOT_EX(B), SLOT_EX(C), SLOT_EX(D), SLOT_EX(E) };
+    return create(name, num, type, slots);
+}
+
+/* The pattern: eight colour bars that move one bar on with each frame. */
+static void pattern(img_t *img, uint64_t frame_no)
+{
+    static const uint32_t bars[8] = { 0xFFFFFF, 0xFFFF00, 0x00FFFF, 0x00FF00, 0xFF00FF, 0xFF0000, 0x0000FF, 0x000000 };
+    for (int y = 0; y < img->h; y++)
+        for (int x = 0; x < img->w; x++) {
+            uint32_t c = bars[((uint64_t)x * 8 / img->w + frame_no) % 8];
+            uint8_t *p = img->px + 4 * ((size_t)y * img->w + x);
+            p[0] = c >> 16; p[1] = c >> 8; p[2] = c; p[3] = 255;
+        }
+}
+
+/* Makes slot s's next frame in the handle's format, with its sub-channel's zoom and mirror. */
+static int make_frame(device_t *d, int s)
+{
+    slot_t *sl = &d->slot[s];
+    size_t len = frame_size(d->v_cs, d->v_w, d->v_h, 0);
+    img_t img, zoomed;
+    if (!len || !img_new(&img, d->v_w, d->v_h, 0)) return RS_NON_SUPPORT;
+    pattern(&img, d->frame_no);
+    double rate = pget(d, K_ZOOM_RATE, s, 0);
+    if (rate > 1) {
+        int w = (int)(img.w / rate), h = (int)(img.h / rate);
+        int x = (int)pget(d, K_ZOOM_LEFT, s, 0), y = (int)pget(d, K_ZOOM_TOP, s, 0);
+        if (w < 1) w = 1;
+        if (h < 1) h = 1;
+        if (x > img.w - w) x = img.w - w;
+        if (y > img.h - h) y = img.h - h;
+        if (img_scale(&img, x, y, w, h, &zoomed, img.w, img.h) == RS_OK) { img_free(&img); img = zoomed; }
+    }
+    img_mirror(&img, pget(d, K_MIRROR_H, s, 0) != 0, pget(d, K_MIRROR_V, s, 0) != 0);
+    if (sl->frame_len != len) {
+        low_free(sl->frame);
+        sl->frame = low_alloc(len);
+        sl->frame_len = sl->frame ? len : 0;
+    }
+    int rs = sl->frame ? img_write(&img, d->v_cs, sl->frame, 0, g_full_range) : RS_GENERAL;
+    img_free(&img);
+    return rs;
+}
+
+/* Makes a frame for every slot with a callback and calls the callbacks, outside the lock. */
+static void deliver(device_t *d)
+{
+    struct { buffer_cb cb; ADDR frame, user; uint32_t len; } calls[5];
+    int n = 0;
+    LOCK();
+    double t = d->v_fps > 0 ? d->frame_no / d->v_fps : 0;
+    for (int s = 0; s < 5; s++) {
+        if (!d->slot[s].cb || make_frame(d, s) != RS_OK) continue;
+        calls[n].cb = d->slot[s].cb;
+        calls[n].frame = A(d->slot[s].frame);
+        calls[n].len = (uint32_t)d->slot[s].frame_len;
+        calls[n++].user = d->slot[s].user;
+    }
+    d->frame_no++;
+    UNLOCK();
+    for (int i = 0; i < n; i++) calls[i].cb(t, calls[i].frame, calls[i].len, 1, calls[i].user);
+}
+
+static void *run_thread(void *arg)
+{
+    device_t *d = arg;
+    struct timespec start, now;
+    clock_gettime(CLOCK_MONOTONIC, &start);
+    for (uint64_t k = 0;; k++) {
+        LOCK();
+        int stop = d->stop_request;
+        double period = 1.0 / (d->v_fps > 0 ? d->v_fps : 30);
+        UNLOCK();
+        if (stop) break;
+        clock_gettime(CLOCK_MONOTONIC, &now);
+        double wait = k * period - ((now.tv_sec - start.tv_sec) + (now.tv_nsec - start.tv_nsec) / 1e9);
+        if (wait > 0) {
+            struct timespec ts = { (time_t)wait, (long)((wait - (time_t)wait) * 1e9) };
+            nanosleep(&ts, NULL);
+            k--;       /* look at the stop request again before the frame is due */
+            continue;
+        }
+        deliver(d);
+    }
+    return NULL;
+}
+
+/* Stops the delivery thread; the lock is held once on entry and on return. */
+static void halt(device_t *d)
+{
+    if (!d->running) return;
+    d->stop_request = 1;
+    pthread_t t = d->thread;
+    d->running = 0;
+    UNLOCK();
+    if (!pthread_equal(t, pthread_self())) pthread_join(t, NULL); else pthread_detach(t);
+    LOCK();
+}
+
+API uint32_t AMESDK_RUN(uint32_t h)
+{
+    ENTER(h);
+    if (d->running) LEAVE(RS_OK);
+    d->stop_request = 0;
+    if (pthread_create(&d->thread, NULL, run_thread, d)) LEAVE(RS_GENERAL);
+    d->running = 1;
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_PAUSE(uint32_t h)
+{
+    ENTER(h);
+    halt(d);
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_STOP(uint32_t h)
+{
+    ENTER(h);
+    halt(d);
+    d->frame_no = 0;
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_STEP(uint32_t h, uint32_t steps)
+{
+    ENTER(h);
+    UNLOCK();
+    for (uint32_t i = 0; i < steps; i++) deliver(d);
+    return RS_OK;
+}
+
+API uint32_t AMESDK_DESTROY(uint32_t h)
+{
+    ENTER(h);
+    halt(d);
+    for (int i = 0; i < MAX_DEV; i++)
+        if (g_dev[i] == d) g_dev[i] = NULL;
+    for (int s = 0; s < 5; s++) low_free(d->slot[s].frame);
+    for (int i = 0; i < d->nprops; i++) free(d->props[i].bytes);
+    free(d->props);
+    free(d);
+    LEAVE(RS_OK);
+}
+
+/* ---- A3: input and format ---- */
+
+#define GETTER(fn, field) API uint32_t fn(uint32_t h, uint32_t *out) { ENTER(h); *out = d->field; LEAVE(RS_OK); }
+#define SETTER(fn, field) API uint32_t fn(uint32_t h, uint32_t in) { ENTER(h); d->field = in; LEAVE(RS_OK); }
+GETTER(AMESDK_AUTO_STANDARD_DETECTION, standard)
+GETTER(AMESDK_GET_STANDARD, standard)
+SETTER(AMESDK_SET_STANDARD, standard)
+GETTER(AMESDK_GET_INPUT, input)
+SETTER(AMESDK_SET_INPUT, input)
+
+API uint32_t AMESDK_GET_VIDEO_FORMAT(uint32_t h, uint32_t *cs, uint32_t *w, uint32_t *hh, uint32_t *bits, double *fps)
+{
+    ENTER(h);
+    *cs = d->v_cs; *w = d->v_w; *hh = d->v_h; *bits = d->v_bits; *fps = d->v_fps;
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_SET_VIDEO_FORMAT(uint32_t h, uint32_t cs, uint32_t w, uint32_t hh, uint32_t bits, double fps)
+{
+    ENTER(h);
+    if (cs == CS_H264) LEAVE(RS_NON_SUPPORT);
+    if (!frame_size(cs, w, hh, 0) || fps <= 0) LEAVE(RS_INVALID_PARAMETER);
+    d->v_cs = cs; d->v_w = w; d->v_h = hh; d->v_bits = bits; d->v_fps = fps;
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_GET_AUDIO_FORMAT(uint32_t h, uint32_t *ch, uint32_t *bits, uint32_t *rate)
+{
+    ENTER(h);
+    *ch = d->a_ch; *bits = d->a_bits; *rate = d->a_rate;
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_SET_AUDIO_FORMAT(uint32_t h, uint32_t ch, uint32_t bits, uint32_t rate)
+{
+    ENTER(h);
+    d->a_ch = ch; d->a_bits = bits; d->a_rate = rate;
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_GET_VIDEO_ENCODER_FORMAT(uint32_t h, uint32_t *cs, uint32_t *w, uint32_t *hh, uint32_t *bits, double *fps,
+                                             uint32_t *mode, uint32_t *bitrate, uint32_t *quality, uint32_t *gop,
+                                             uint32_t *interlace, uint32_t *aspect, uint32_t *complexity)
+{
+    ENTER(h);
+    venc_t *e = &d->venc;
+    *cs = e->cs; *w = e->w; *hh = e->h; *bits = e->bits; *fps = e->fps; *mode = e->mode; *bitrate = e->bitrate;
+    *quality = e->quality; *gop = e->gop; *interlace = e->interlace; *aspect = e->aspect; *complexity = e->complexity;
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_SET_VIDEO_ENCODER_FORMAT(uint32_t h, uint32_t cs, uint32_t w, uint32_t hh, uint32_t bits, double fps,
+                                             uint32_t mode, uint32_t bitrate, uint32_t quality, uint32_t gop,
+                                             uint32_t interlace, uint32_t aspect, uint32_t complexity)
+{
+    ENTER(h);
+    venc_t *e = &d->venc;
+    e->cs = cs; e->w = w; e->h = hh; e->bits = bits; e->fps = fps; e->mode = mode; e->bitrate = bitrate;
+    e->quality = quality; e->gop = gop; e->interlace = interlace; e->aspect = aspect; e->complexity = complexity;
+    LEAVE(RS_OK);
+}
+
+#define VENC_FIELDS(X) X(cs) X(w) X(h) X(bits) X(fps) X(profile) X(level) X(entropy) X(mode) X(bitrate) X(quality) \
+    X(gop) X(interlace) X(bframes) X(slices) X(layers) X(scenecut) X(mbbrc) X(extbrc) X(minqp) X(maxqp) X(vbvmax) \
+    X(vbvbuf) X(cbrvar) X(aspect) X(complexity)
+#define OUT_PARAM(f) , __typeof__(((venc_t *)0)->f) *f
+#define IN_PARAM(f) , __typeof__(((venc_t *)0)->f) f
+#define COPY_OUT(f) *f = d->venc.f;
+#define COPY_IN(f) d->venc.f = f;
+
+API uint32_t AMESDK_GET_FORMAT_EX(uint32_t hdev VENC_FIELDS(OUT_PARAM))
+{
+    ENTER(hdev);
+    VENC_FIELDS(COPY_OUT)
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_SET_FORMAT_EX(uint32_t hdev VENC_FIELDS(IN_PARAM))
+{
+    ENTER(hdev);
+    VENC_FIELDS(COPY_IN)
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_GET_AUDIO_ENCODER_FORMAT(uint32_t h, uint32_t *ch, uint32_t *bits, uint32_t *rate, uint32_t *bitrate)
+{
+    ENTER(h);
+    *ch = d->ae_ch; *bits = d->ae_bits; *rate = d->ae_rate; *bitrate = d->ae_bitrate;
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_SET_AUDIO_ENCODER_FORMAT(uint32_t h, uint32_t ch, uint32_t bits, uint32_t rate, uint32_t bitrate)
+{
+    ENTER(h);
+    d->ae_ch = ch; d->ae_bits = bits; d->ae_rate = rate; d->ae_bitrate = bitrate;
+    LEAVE(RS_OK);
+}
+
+/* Settings kept per sub-channel. */
+#define SUB_GET(fn, kind) API uint32_t fn(uint32_t h, uint32_t *out, uint32_t sub) \
+    { ENTER(h); *out = (uint32_t)pget(d, kind, sub, 0); LEAVE(RS_OK); }
+#define SUB_SET(fn, kind) API uint32_t fn(uint32_t h, uint32_t in, uint32_t sub) \
+    { ENTER(h); LEAVE(pset(d, kind, sub, 0, in)); }
+SUB_GET(AMESDK_GET_DEINTERLACE, K_DEINTERLACE)
+SUB_SET(AMESDK_SET_DEINTERLACE, K_DEINTERLACE)
+SUB_GET(AMESDK_GET_DOUBLE_FRAMERATE, K_DOUBLE_FPS)
+SUB_SET(AMESDK_SET_DOUBLE_FRAMERATE, K_DOUBLE_FPS)
+SUB_GET(AMESDK_GET_DOWNSAMPLE_SCALE, K_DOWNSAMPLE)
+SUB_SET(AMESDK_SET_DOWNSAMPLE_SCALE, K_DOWNSAMPLE)
+SUB_GET(AMESDK_GET_AUDIO_SOUND_RENDERER, K_SOUND)
+SUB_SET(AMESDK_SET_AUDIO_SOUND_RENDERER, K_SOUND)
+SUB_GET(AMESDK_GET_VOLUME, K_VOLUME)
+SUB_SET(AMESDK_SET_VOLUME, K_VOLUME)
+
+API uint32_t AMESDK_GET_MIRROR(uint32_t h, uint32_t *horizontal, uint32_t *vertical, uint32_t sub)
+{
+    ENTER(h);
+    *horizontal = (uint32_t)pget(d, K_MIRROR_H, sub, 0);
+    *vertical = (uint32_t)pget(d, K_MIRROR_V, sub, 0);
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_SET_MIRROR(uint32_t h, uint32_t horizontal, uint32_t vertical, uint32_t sub)
+{
+    ENTER(h);
+    LEAVE(pset(d, K_MIRROR_H, sub, 0, horizontal) | pset(d, K_MIRROR_V, sub, 0, vertical));
+}
+
+API uint32_t AMESDK_GET_REGION_DISPLAY(uint32_t h, uint32_t *x, uint32_t *y, uint32_t *w, uint32_t *hh, uint32_t sub)
+{
+    ENTER(h);
+    *x = (uint32_t)pget(d, K_CROP_X, sub, 0); *y = (uint32_t)pget(d, K_CROP_Y, sub, 0);
+    *w = (uint32_t)pget(d, K_CROP_W, sub, 0); *hh = (uint32_t)pget(d, K_CROP_H, sub, 0);
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_SET_REGION_DISPLAY(uint32_t h, uint32_t x, uint32_t y, uint32_t w, uint32_t hh, uint32_t sub)
+{
+    ENTER(h);
+    LEAVE(pset(d, K_CROP_X, sub, 0, x) | pset(d, K_CROP_Y, sub, 0, y) | pset(d, K_CROP_W, sub, 0, w) | pset(d, K_CROP_H, sub, 0, hh));
+}
+
+API uint32_t AMESDK_OTHER_ZOOM(uint32_t h, uint32_t left, uint32_t top, double rate, uint32_t sub)
+{
+    ENTER(h);
+    if (rate <= 0) LEAVE(RS_INVALID_PARAMETER);
+    LEAVE(pset(d, K_ZOOM_LEFT, sub, 0, left) | pset(d, K_ZOOM_TOP, sub, 0, top) | pset(d, K_ZOOM_RATE, sub, 0, rate));
+}
+
+API uint32_t AMESDK_OTHER_REFRESH_DISPLAY_WINDOW(uint32_t h, uint32_t sub)
+{
+    ENTER(h);
+    LEAVE(RS_OK);
+}
+
+/* ---- A4: tuner and signal ---- */
+
+GETTER(AMESDK_GET_BANDWIDTH, bandwidth)
+SETTER(AMESDK_SET_BANDWIDTH, bandwidth)
+GETTER(AMESDK_GET_MODE, mode)
+SETTER(AMESDK_SET_MODE, mode)
+GETTER(AMESDK_GET_FREQUENCY, frequency)
+SETTER(AMESDK_SET_FREQUENCY, frequency)
+
+API uint32_t AMESDK_GET_STRENGTH(uint32_t h, uint32_t *out) { ENTER(h); *out = d->running ? 100 : 0; LEAVE(RS_OK); }
+API uint32_t AMESDK_GET_QUALITY(uint32_t h, uint32_t *out) { ENTER(h); *out = d->running ? 100 : 0; LEAVE(RS_OK); }
+API uint32_t AMESDK_GET_LOCK(uint32_t h, uint32_t *out) { ENTER(h); *out = d->running; LEAVE(RS_OK); }
+API uint32_t AMESDK_GET_SIGNAL_LOCK(uint32_t h, uint32_t *out) { ENTER(h); *out = d->running; LEAVE(RS_OK); }
+
+API uint32_t AMESDK_GET_PRESENT(uint32_t h, uint32_t *out)
+{
+    ENTER(h);
+    char name[1024];
+    *out = 0;
+    for (int i = 0; env_name("AMESDK_DEVICES", i, name, sizeof name) >= 0; i++)
+        if (!strcmp(name, d->name)) *out = 1;
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_GET_FPS(uint32_t h, uint32_t *out, uint32_t sub)
+{
+    ENTER(h);
+    *out = d->running ? (uint32_t)lround(d->v_fps) : 0;
+    LEAVE(RS_OK);
+}
+
+/* ---- A5: device properties ---- */
+
+#define PROP_GET(fn, kind) API uint32_t fn(uint32_t h, uint32_t prop, uint32_t *out, uint32_t sub) \
+    { ENTER(h); *out = (uint32_t)pget(d, kind, sub, prop); LEAVE(RS_OK); }
+#define PROP_SET(fn, kind) API uint32_t fn(uint32_t h, uint32_t prop, uint32_t in, uint32_t sub) \
+    { ENTER(h); LEAVE(pset(d, kind, sub, prop, in)); }
+PROP_GET(AMESDK_GET_CAMERACONTROL_PROPERTY, K_CAMERA)
+PROP_SET(AMESDK_SET_CAMERACONTROL_PROPERTY, K_CAMERA)
+PROP_GET(AMESDK_GET_VIDEOPROCAMP_PROPERTY, K_PROCAMP)
+PROP_SET(AMESDK_SET_VIDEOPROCAMP_PROPERTY, K_PROCAMP)
+
+API uint32_t AMESDK_GET_VIDEOPROCAMP_PROPERTY_PAGE(uint32_t h, ADDR parent, uint32_t sub)
+{
+    ENTER(h);
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_GET_VIDEOCOMPRESSION_PROPERTY(uint32_t h, uint32_t prop, uint32_t *out) { ENTER(h); *out = (uint32_t)pget(d, K_COMPRESSION, 0, prop); LEAVE(RS_OK); }
+API uint32_t AMESDK_SET_VIDEOCOMPRESSION_PROPERTY(uint32_t h, uint32_t prop, uint32_t in) { ENTER(h); LEAVE(pset(d, K_COMPRESSION, 0, prop, in)); }
+API uint32_t AMESDK_GET_CUSTOM_PROPERTY(uint32_t h, uint32_t prop, uint32_t *out) { ENTER(h); *out = (uint32_t)pget(d, K_CUSTOM, 0, prop); LEAVE(RS_OK); }
+API uint32_t AMESDK_SET_CUSTOM_PROPERTY(uint32_t h, uint32_t prop, uint32_t in) { ENTER(h); LEAVE(pset(d, K_CUSTOM, 0, prop, in)); }
+
+API uint32_t AMESDK_GET_CUSTOM_PROPERTY_EX(uint32_t h, uint32_t prop, ADDR value, uint32_t nbytes)
+{
+    ENTER(h);
+    if (!value) LEAVE(RS_INVALID_PARAMETER);
+    prop_t *p = prop_find(d, K_CUSTOM_EX, 0, prop, 0);
+    uint32_t n = p ? (p->nbytes < nbytes ? p->nbytes : nbytes) : 0;
+    memset(P(value), 0, nbytes);
+    if (n) memcpy(P(value), p->bytes, n);
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_SET_CUSTOM_PROPERTY_EX(uint32_t h, uint32_t prop, ADDR value, uint32_t nbytes)
+{
+    ENTER(h);
+    if (!value && nbytes) LEAVE(RS_INVALID_PARAMETER);
+    prop_t *p = prop_find(d, K_CUSTOM_EX, 0, prop, 1);
+    uint8_t *bytes = p ? malloc(nbytes ? nbytes : 1) : NULL;
+    if (!bytes) LEAVE(RS_GENERAL);
+    memcpy(bytes, P(value), nbytes);
+    free(p->bytes);
+    p->bytes = bytes;
+    p->nbytes = nbytes;
+    LEAVE(RS_OK);
+}
+
+/* ---- A14: memory helpers ---- */
+
+API uint64_t HELPER_OBJPTR(void *obj) { return (uint64_t)(uintptr_t)obj; }
+API ADDR HELPER_MALLOC(uint32_t size) { return A(low_alloc(size)); }
+API void *HELPER_FREE(ADDR p) { low_free(P(p)); return NULL; }
+API ADDR HELPER_MEMCPY(ADDR dst, ADDR src, uint32_t size)
+{
+    if (dst && src) memcpy(P(dst), P(src), size);
+    return dst;
+}
