@@ -33,8 +33,9 @@ typedef struct {
     ADDR window, user;
     buffer_cb cb;
     uint32_t overlay, enhanced, aspect;
-    uint8_t *frame;         /* the last frame made for this slot */
+    uint8_t *frame;         /* the last frame made for this slot, in its colour space and size */
     size_t frame_len;
+    uint32_t frame_cs, frame_w, frame_h;
 } slot_t;
 
 typedef struct {
@@ -278,6 +279,7 @@ static int make_frame(device_t *d, int s)
         sl->frame = low_alloc(len);
         sl->frame_len = sl->frame ? len : 0;
     }
+    sl->frame_cs = d->v_cs; sl->frame_w = d->v_w; sl->frame_h = d->v_h;
     int rs = sl->frame ? img_write(&img, d->v_cs, sl->frame, 0, g_full_range) : RS_GENERAL;
     img_free(&img);
     return rs;
@@ -614,6 +616,220 @@ API uint32_t AMESDK_SET_CUSTOM_PROPERTY_EX(uint32_t h, uint32_t prop, ADDR value
     free(p->bytes);
     p->bytes = bytes;
     p->nbytes = nbytes;
+    LEAVE(RS_OK);
+}
+
+/* ---- A6: snapshots ---- */
+
+/* Encodes the crop of a frame, scaled to the destination size, to the file and the stream buffer given. */
+static uint32_t snapshot(const uint8_t *frame, uint32_t cs, uint32_t w, uint32_t h, uint32_t cx, uint32_t cy,
+                         uint32_t cw, uint32_t ch, uint32_t dw, uint32_t dh, int jpg, uint32_t quality,
+                         const char *path, ADDR stream, uint32_t *stream_size)
+{
+    img_t img, scaled;
+    uint8_t *data;
+    size_t len;
+    uint32_t rs = img_read(&img, cs, frame, w, h, 0, g_full_range);
+    if (rs) return rs;
+    if (!cw || !ch) { cx = cy = 0; cw = w; ch = h; }
+    rs = img_scale(&img, cx, cy, cw, ch, &scaled, dw ? dw : cw, dh ? dh : ch);
+    img_free(&img);
+    if (rs) return rs;
+    rs = img_encode(&scaled, jpg, quality, g_full_range, &data, &len);
+    img_free(&scaled);
+    if (rs) return rs;
+    if (path && *path) rs = write_file(path, data, len);
+    if (!rs && stream && stream_size) {
+        if (*stream_size < len) rs = RS_NEED_MORE_DATA;
+        else memcpy(P(stream), data, len);
+        *stream_size = (uint32_t)len;
+    }
+    free(data);
+    return rs;
+}
+
+static uint32_t device_snapshot(uint32_t h, const char *path, int jpg, uint32_t quality, uint32_t sub)
+{
+    ENTER(h);
+    if (sub >= 5 || !path || !*path) LEAVE(RS_INVALID_PARAMETER);
+    slot_t *sl = &d->slot[sub];
+    if (!sl->frame) {
+        uint32_t rs = make_frame(d, sub);
+        if (rs) LEAVE(rs);
+    }
+    LEAVE(snapshot(sl->frame, sl->frame_cs, sl->frame_w, sl->frame_h, 0, 0, 0, 0, 0, 0, jpg, quality, path, 0, NULL));
+}
+
+API uint32_t AMESDK_OTHER_SNAPSHOT_BMP(uint32_t h, const char *path, uint32_t sub)
+{
+    return device_snapshot(h, path, 0, 0, sub);
+}
+
+API uint32_t AMESDK_OTHER_SNAPSHOT_JPG(uint32_t h, const char *path, uint32_t quality, uint32_t sub)
+{
+    return device_snapshot(h, path, 1, quality, sub);
+}
+
+#define FRAME_SNAPSHOT(...) { ENTER(h); LEAVE(frame ? snapshot(P(frame), cs, w, hh, __VA_ARGS__) : RS_INVALID_PARAMETER); }
+
+API uint32_t AMESDK_OTHER_SNAPSHOT_BMP_EX_FRAME(uint32_t h, const char *path, ADDR frame, uint32_t cs, uint32_t w,
+                                               uint32_t hh, uint32_t bits, int async)
+FRAME_SNAPSHOT(0, 0, 0, 0, 0, 0, 0, 0, path, 0, NULL)
+
+API uint32_t AMESDK_OTHER_SNAPSHOT_BMP_EX_CROP(uint32_t h, const char *path, ADDR frame, uint32_t cs, uint32_t w,
+                                              uint32_t hh, uint32_t bits, uint32_t cx, uint32_t cy, uint32_t cw,
+                                              uint32_t ch, uint32_t dw, uint32_t dh, int async, ADDR stream,
+                                              uint32_t *stream_size)
+FRAME_SNAPSHOT(cx, cy, cw, ch, dw, dh, 0, 0, path, stream, stream_size)
+
+API uint32_t AMESDK_OTHER_SNAPSHOT_JPG_EX_FRAME(uint32_t h, const char *path, ADDR frame, uint32_t cs, uint32_t w,
+                                               uint32_t hh, uint32_t bits, uint32_t quality, int async)
+FRAME_SNAPSHOT(0, 0, 0, 0, 0, 0, 1, quality, path, 0, NULL)
+
+API uint32_t AMESDK_OTHER_SNAPSHOT_JPG_EX_CROP(uint32_t h, const char *path, ADDR frame, uint32_t cs, uint32_t w,
+                                              uint32_t hh, uint32_t bits, uint32_t cx, uint32_t cy, uint32_t cw,
+                                              uint32_t ch, uint32_t dw, uint32_t dh, uint32_t quality, int async,
+                                              ADDR stream, uint32_t *stream_size)
+FRAME_SNAPSHOT(cx, cy, cw, ch, dw, dh, 1, quality, path, stream, stream_size)
+
+API uint32_t AMESDK_OTHER_SNAPSHOT_JPG_EX_STREAM(uint32_t h, ADDR stream, uint32_t *stream_size, ADDR frame, uint32_t cs,
+                                                uint32_t w, uint32_t hh, uint32_t bits, uint32_t quality, int async)
+FRAME_SNAPSHOT(0, 0, 0, 0, 0, 0, 1, quality, NULL, stream, stream_size)
+
+/* ---- A7: frame utilities ---- */
+
+/* Converts (and scales, when the sizes differ) a frame, mirrors it and sets the alpha byte when >= 0. */
+static uint32_t convert(uint32_t from, uint32_t to, uint32_t cxo, uint32_t cyo, uint32_t cwo, uint32_t cxe,
+                        uint32_t cye, uint32_t cwe, ADDR out, ADDR in, int alpha, uint32_t hmirror, uint32_t vmirror)
+{
+    img_t img, scaled;
+    if (!out) return RS_INVALID_PARAMETER;
+    uint32_t rs = img_read(&img, from, P(in), cxo, cyo, cwo, g_full_range);
+    if (rs) return rs;
+    if ((cxe && cxe != cxo) || (cye && cye != cyo)) {
+        rs = img_scale(&img, 0, 0, img.w, img.h, &scaled, cxe ? cxe : cxo, cye ? cye : cyo);
+        img_free(&img);
+        if (rs) return rs;
+        img = scaled;
+    }
+    img_mirror(&img, hmirror, vmirror);
+    if (alpha >= 0)
+        for (size_t i = 0; i < (size_t)img.w * img.h; i++) img.px[4 * i + 3] = (uint8_t)alpha;
+    rs = img_write(&img, to, P(out), cwe, g_full_range);
+    img_free(&img);
+    return rs;
+}
+
+#define SIZES uint32_t cxo, uint32_t cyo, uint32_t cwo, uint32_t cxe, uint32_t cye, uint32_t cwe, ADDR out, ADDR in
+#define CONVERT_ALPHA(fn, from, to) API uint32_t fn(SIZES, uint8_t alpha, uint32_t hm, uint32_t vm) \
+    { return convert(from, to, cxo, cyo, cwo, cxe, cye, cwe, out, in, alpha, hm, vm); }
+#define CONVERT(fn, from, to) API uint32_t fn(SIZES, uint32_t hm, uint32_t vm) \
+    { return convert(from, to, cxo, cyo, cwo, cxe, cye, cwe, out, in, -1, hm, vm); }
+CONVERT_ALPHA(COLORSPACE_YUY2_TO_RGB32_MMX, CS_YUY2, CS_RGB32)
+CONVERT_ALPHA(COLORSPACE_YUY2_TO_BGR32_MMX, CS_YUY2, CS_BGR32)
+CONVERT_ALPHA(COLORSPACE_UYVY_TO_RGB32_MMX, CS_UYVY, CS_RGB32)
+CONVERT_ALPHA(COLORSPACE_UYVY_TO_BGR32_MMX, CS_UYVY, CS_BGR32)
+CONVERT_ALPHA(COLORSPACE_YV12_TO_RGB32_MMX, CS_YV12, CS_RGB32)
+CONVERT_ALPHA(COLORSPACE_YV12_TO_BGR32_MMX, CS_YV12, CS_BGR32)
+CONVERT(COLORSPACE_YUY2_TO_RGB24_MMX, CS_YUY2, CS_RGB24)
+CONVERT(COLORSPACE_YUY2_TO_BGR24_MMX, CS_YUY2, CS_BGR24)
+CONVERT(COLORSPACE_UYVY_TO_RGB24_MMX, CS_UYVY, CS_RGB24)
+CONVERT(COLORSPACE_UYVY_TO_BGR24_MMX, CS_UYVY, CS_BGR24)
+CONVERT(COLORSPACE_YV12_TO_RGB24_MMX, CS_YV12, CS_RGB24)
+CONVERT(COLORSPACE_YV12_TO_BGR24_MMX, CS_YV12, CS_BGR24)
+CONVERT(COLORSPACE_YUY2_TO_YV12_MMX, CS_YUY2, CS_YV12)
+CONVERT(COLORSPACE_YV12_TO_YUY2_MMX, CS_YV12, CS_YUY2)
+
+API uint32_t RESIZE_MMX(uint32_t cs, SIZES, uint32_t method)
+{
+    return cxe && cye ? convert(cs, cs, cxo, cyo, cwo, cxe, cye, cwe, out, in, -1, 0, 0) : RS_INVALID_PARAMETER;
+}
+
+API uint32_t ROTATE_BOUNDARY_MMX(uint32_t cxo, uint32_t cyo, uint32_t *cxe, uint32_t *cye, double angle)
+{
+    double a = angle * M_PI / 180, c = fabs(cos(a)), s = fabs(sin(a));
+    *cxe = (uint32_t)ceil(cxo * c + cyo * s - 1e-6);
+    *cye = (uint32_t)ceil(cxo * s + cyo * c - 1e-6);
+    return RS_OK;
+}
+
+/* Turns the source clockwise (on screen) about its centre into the destination's centre. */
+API uint32_t ROTATE_MMX(uint32_t cs, SIZES, double angle, uint32_t method, ADDR out_temp, ADDR in_temp, uint32_t clear)
+{
+    img_t src, dst;
+    uint32_t rs = img_read(&src, cs, P(in), cxo, cyo, cwo, g_full_range);
+    if (rs) return rs;
+    if (!out || !cxe || !cye) rs = RS_INVALID_PARAMETER;
+    else if (clear) {
+        if (img_new(&dst, cxe, cye, src.yuv)) img_fill(&dst, 0x000000, g_full_range); else rs = RS_INVALID_PARAMETER;
+    } else rs = img_read(&dst, cs, P(out), cxe, cye, cwe, g_full_range);
+    if (rs) { img_free(&src); return rs; }
+    img_domain(&dst, src.yuv, g_full_range);
+    double a = angle * M_PI / 180, c = cos(a), s = sin(a);
+    for (uint32_t y = 0; y < cye; y++)
+        for (uint32_t x = 0; x < cxe; x++) {
+            double dx = x + 0.5 - cxe / 2.0, dy = y + 0.5 - cye / 2.0;
+            double sx = floor(c * dx + s * dy + cxo / 2.0 + 1e-9), sy = floor(-s * dx + c * dy + cyo / 2.0 + 1e-9);
+            if (sx >= 0 && sy >= 0 && sx < cxo && sy < cyo)
+                memcpy(dst.px + 4 * ((size_t)y * cxe + x), src.px + 4 * ((size_t)sy * cxo + (size_t)sx), 4);
+        }
+    rs = img_write(&dst, cs, P(out), cwe, g_full_range);
+    img_free(&src);
+    img_free(&dst);
+    return rs;
+}
+
+API uint32_t AMESDK_OTHER_GET_AUDIO_BUFFER_VOLUME_DB(ADDR buffer, uint32_t len, uint32_t channels, uint32_t bits,
+                                                     uint32_t frequency, uint32_t ch, double *db)
+{
+    uint32_t bytes = bits / 8, frame = bytes * channels;
+    if (!buffer || !db || ch >= channels || bytes < 1 || bytes > 4) return RS_INVALID_PARAMETER;
+    double sum = 0, full = ldexp(1, bits - 1);
+    uint32_t n = len / frame;
+    for (uint32_t i = 0; i < n; i++) {
+        const uint8_t *q = P(buffer) + (size_t)i * frame + ch * bytes;
+        int32_t v;
+        if (bytes == 1) v = q[0] - 128;
+        else {
+            uint32_t u = 0;
+            for (uint32_t b = 0; b < bytes; b++) u |= (uint32_t)q[b] << (8 * b + 8 * (4 - bytes));
+            v = (int32_t)u >> (8 * (4 - bytes));
+        }
+        sum += (double)v * v;
+    }
+    double rms = n ? sqrt(sum / n) / full : 0;
+    *db = rms > 0 ? 20 * log10(rms) : -100;
+    return RS_OK;
+}
+
+API uint32_t AMESDK_DI_DEINTERLACE_METHOD(uint32_t h, uint32_t type)
+{
+    ENTER(h);
+    LEAVE(pset(d, K_DI_METHOD, 0, 0, type));
+}
+
+/* Blends each line with the next (method 0), or doubles the even lines, in one plane. */
+static void deinterlace_plane(uint8_t *p, size_t row_bytes, uint32_t rows, int blend)
+{
+    for (uint32_t y = blend ? 0 : 1; y + (blend ? 1 : 0) < rows; y += blend ? 1 : 2)
+        for (size_t i = 0; i < row_bytes; i++) {
+            uint8_t *q = p + y * row_bytes + i;
+            *q = blend ? (uint8_t)((q[0] + q[row_bytes] + 1) / 2) : q[-(ptrdiff_t)row_bytes];
+        }
+}
+
+API uint32_t AMESDK_DI_DEINTERLACE(uint32_t h, ADDR frame, uint32_t size)
+{
+    ENTER(h);
+    size_t need = frame_size(d->v_cs, d->v_w, d->v_h, 0);
+    if (!frame || size < need) LEAVE(RS_INVALID_PARAMETER);
+    int blend = pget(d, K_DI_METHOD, 0, 0) == 0;
+    if (d->v_cs == CS_YV12 || d->v_cs == CS_I420) {
+        size_t cw = (d->v_w + 1) / 2, chh = (d->v_h + 1) / 2;
+        deinterlace_plane(P(frame), d->v_w, d->v_h, blend);
+        deinterlace_plane(P(frame) + (size_t)d->v_w * d->v_h, cw, chh, blend);
+        deinterlace_plane(P(frame) + (size_t)d->v_w * d->v_h + cw * chh, cw, chh, blend);
+    } else deinterlace_plane(P(frame), need / d->v_h, d->v_h, blend);
     LEAVE(RS_OK);
 }
 

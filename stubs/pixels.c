@@ -235,6 +235,7 @@ int img_scale(const img_t *src, int sx, int sy, int sw, int sh, img_t *dst, int 
 void img_mirror(img_t *img, int horizontal, int vertical)
 {
     uint32_t *p = (uint32_t *)img->px, t;
+    if (!horizontal && !vertical) return;
     for (int y = 0; y < (vertical ? img->h / 2 : img->h); y++)
         for (int x = 0; x < (vertical ? img->w : img->w / 2); x++) {
             size_t a = (size_t)y * img->w + x;

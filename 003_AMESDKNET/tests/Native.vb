@@ -18,3 +18,27 @@ Public Module Native
     End Function
 
 End Module
+
+''' <summary>Frames for the stand-in, in memory from HELPER_MALLOC (below 4 GB for 003).</summary>
+Public Module Frames
+
+    Public Function Frame(ByVal ParamArray bytes As Byte()) As Addr
+        Dim address = EXPORTS.HELPER_MALLOC(CUInt(Math.Max(bytes.Length, 1)))
+        Write(address, bytes)
+        Return address
+    End Function
+
+    Public Function TempFolder() As String
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "amesdk-tests-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Return folder
+    End Function
+
+    ''' <summary>The BMP's width, height, bit count and its top row's bytes (B, G, R each).</summary>
+    Public Function BmpTopRow(ByVal bmp As Byte()) As (Width As Integer, Height As Integer, Bits As Integer, Row As Byte())
+        Dim width = BitConverter.ToInt32(bmp, 18), height = BitConverter.ToInt32(bmp, 22)
+        Dim pitch = (width * 3 + 3) And Not 3
+        Return (width, height, BitConverter.ToInt16(bmp, 28), bmp.Skip(BitConverter.ToInt32(bmp, 10) + (height - 1) * pitch).Take(width * 3).ToArray())
+    End Function
+
+End Module
