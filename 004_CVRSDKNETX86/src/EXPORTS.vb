@@ -21,8 +21,8 @@ Public Class EXPORTS
     Public Declare Function CVRSDK_REMOVE_CHANNEL_WINDOW Lib "CVRSDK.X86.DLL" (ByVal pVideoRenderer As UInt32, ByVal pChannelWindow As UInt32) As UInt32
     Public Declare Function CVRSDK_RESIZE_CHANNEL_WINDOW Lib "CVRSDK.X86.DLL" (ByVal pChannelWindow As UInt32) As UInt32
     Public Declare Function CVRSDK_SHOW_OVERLAY_BUFFER Lib "CVRSDK.X86.DLL" (ByVal pChannelWindow As UInt32, ByVal pOverlayWindow As UInt32, ByVal bShowOverlay As UInt32, ByVal nPositionX As UInt32, ByVal nPositionY As UInt32) As UInt32
-    Public Declare Function CVRSDK_SNAPSHOT_BMP Lib "CVRSDK.X86.DLL" (ByVal pChannelWindow As UInt32, ByVal pszFilePathName As Char) As UInt32
-    Public Declare Function CVRSDK_SNAPSHOT_JPG Lib "CVRSDK.X86.DLL" (ByVal pChannelWindow As UInt32, ByVal pszFilePathName As Char) As UInt32
+    Public Declare Function CVRSDK_SNAPSHOT_BMP Lib "CVRSDK.X86.DLL" (ByVal pChannelWindow As UInt32, ByVal pszFilePathName As String) As UInt32
+    Public Declare Function CVRSDK_SNAPSHOT_JPG Lib "CVRSDK.X86.DLL" (ByVal pChannelWindow As UInt32, ByVal pszFilePathName As String) As UInt32
     Public Declare Function CVRSDK_UNLOCK_OVERLAY_BUFFER Lib "CVRSDK.X86.DLL" (ByVal pChannelWindow As UInt32, ByVal pOverlayWindow As UInt32, ByVal pMemoryDC As UInt32) As UInt32
     ''' <summary>
     ''' pVideoFrameBuffer is a raw 32-bit address, so the frame memory must stay in place until the

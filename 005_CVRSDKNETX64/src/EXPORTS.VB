@@ -20,13 +20,13 @@ Public Class EXPORTS
 
     Declare Function CVRSDK_SHOW_OVERLAY_BUFFER Lib "CVRSDK.X64.DLL" (ByVal pChannelWindow As ULong, ByVal pOverlayWindow As ULong, ByVal bShowOverlay As UInteger, ByVal nPositionX As UInteger, ByVal nPositionY As UInteger) As UInteger
 
-    Declare Function CVRSDK_SNAPSHOT_BMP Lib "CVRSDK.X64.DLL" (ByVal pChannelWindow As ULong, ByVal pszFilePathName As Char) As UInteger
+    Declare Function CVRSDK_SNAPSHOT_BMP Lib "CVRSDK.X64.DLL" (ByVal pChannelWindow As ULong, ByVal pszFilePathName As String) As UInteger
 
-    Declare Function CVRSDK_SNAPSHOT_JPG Lib "CVRSDK.X64.DLL" (ByVal pChannelWindow As ULong, ByVal pszFilePathName As Char) As UInteger
+    Declare Function CVRSDK_SNAPSHOT_JPG Lib "CVRSDK.X64.DLL" (ByVal pChannelWindow As ULong, ByVal pszFilePathName As String) As UInteger
 
     Declare Function CVRSDK_UNLOCK_OVERLAY_BUFFER Lib "CVRSDK.X64.DLL" (ByVal pChannelWindow As ULong, ByVal pOverlayWindow As ULong, ByVal pMemoryDC As Integer) As UInteger
 
-    Declare Function CVRSDK_UPDATE_VIDEO_BUFFER Lib "CVRSDK.X64.DLL" (ByVal pChannelWindow As ULong, ByVal pVideoFrameBuffer As UInteger, ByVal nVideoColorSpaceType As UInteger, ByVal nVideoWidth As UInteger, ByVal nVideoHeight As UInteger, ByVal bVideoIsInterleaved As UInteger) As UInteger
+    Declare Function CVRSDK_UPDATE_VIDEO_BUFFER Lib "CVRSDK.X64.DLL" (ByVal pChannelWindow As ULong, ByVal pVideoFrameBuffer As ULong, ByVal nVideoColorSpaceType As UInteger, ByVal nVideoWidth As UInteger, ByVal nVideoHeight As UInteger, ByVal bVideoIsInterleaved As UInteger) As UInteger
 
 
 End Class
