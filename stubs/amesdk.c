@@ -22,11 +22,16 @@ typedef uint32_t ADDR;
 #define P(a) ((uint8_t *)(uintptr_t)(a))
 
 typedef uint32_t (*buffer_cb)(double sample_time, ADDR buffer, uint32_t len, uint32_t key_frame, ADDR user);
+typedef uint32_t (*session_cb)(uint32_t stream, const char *user, uint32_t address, ADDR data);
+typedef uint32_t (*set_property_cb)(uint32_t stream, const char *property, const char *value, ADDR data);
+typedef char *(*get_property_cb)(uint32_t stream, ADDR property, ADDR data);
+struct leave { session_cb cb; char user[256]; ADDR data; };   /* a leave callback owed after a client goes */
 
 /* Settings kept per handle, sub-channel and property number. */
 enum { K_DEINTERLACE = 1, K_MIRROR_H, K_MIRROR_V, K_CROP_X, K_CROP_Y, K_CROP_W, K_CROP_H, K_DOUBLE_FPS,
        K_DOWNSAMPLE, K_SOUND, K_VOLUME, K_ZOOM_LEFT, K_ZOOM_TOP, K_ZOOM_RATE, K_CAMERA, K_PROCAMP,
-       K_COMPRESSION, K_CUSTOM, K_CUSTOM_EX, K_DI_METHOD };
+       K_COMPRESSION, K_CUSTOM, K_CUSTOM_EX, K_DI_METHOD, K_NET_VIDEO, K_NET_AUDIO, K_NET_SESSION, K_NET_TEXT,
+       K_NET_PID, K_NET_FOLDER, K_NET_PORT, K_NET_CUSTOM };
 typedef struct { uint32_t kind, sub, prop; double value; uint8_t *bytes; uint32_t nbytes; } prop_t;
 
 typedef struct {
@@ -61,7 +66,14 @@ typedef struct dev {
     int running, stop_request;
     pthread_t thread;
     uint64_t frame_no;
+    uint64_t encoded;       /* frames encoded, for the GOP */
+    uint8_t *stream, *decoded;
+    struct net *net;
 } device_t;
+
+/* A handle on a recording or a connected network client delivers its samples instead of the pattern. */
+typedef struct { ADDR data; uint32_t len, key; double t; } sample_t;
+static int source_samples(device_t *d, sample_t *out, int max);
 
 #define MAX_DEV 256
 static device_t *g_dev[MAX_DEV];
@@ -101,6 +113,24 @@ static prop_t *prop_find(device_t *d, uint32_t kind, uint32_t sub, uint32_t prop
     memset(p, 0, sizeof *p);
     p->kind = kind; p->sub = sub; p->prop = prop;
     return p;
+}
+
+/* Keeps a copy of n bytes (in low memory, for the callers with 32-bit addresses) under the property. */
+static prop_t *pbytes(device_t *d, uint32_t kind, uint32_t sub, uint32_t prop, const void *bytes, uint32_t n)
+{
+    prop_t *p = prop_find(d, kind, sub, prop, 1);
+    uint8_t *copy = p ? low_alloc(n + 1) : NULL;
+    if (!copy) return NULL;
+    if (n) memcpy(copy, bytes, n);
+    low_free(p->bytes);
+    p->bytes = copy;
+    p->nbytes = n;
+    return p;
+}
+
+static prop_t *ptext(device_t *d, uint32_t kind, uint32_t sub, uint32_t prop, const char *text)
+{
+    return pbytes(d, kind, sub, prop, text ? text : "", text ? (uint32_t)strlen(text) : 0);
 }
 
 static double pget(device_t *d, uint32_t kind, uint32_t sub, uint32_t prop)
@@ -285,23 +315,27 @@ static int make_frame(device_t *d, int s)
     return rs;
 }
 
-/* Makes a frame for every slot with a callback and calls the callbacks, outside the lock. */
+/* Makes a frame (or takes the source's samples) for every slot with a callback and calls the
+ * callbacks, outside the lock. */
 static void deliver(device_t *d)
 {
-    struct { buffer_cb cb; ADDR frame, user; uint32_t len; } calls[5];
+    static __thread struct { buffer_cb cb; ADDR user; sample_t s; } calls[5 * 64];
+    sample_t samples[64];
     int n = 0;
     LOCK();
-    double t = d->v_fps > 0 ? d->frame_no / d->v_fps : 0;
+    int ns = source_samples(d, samples, 64);
     for (int s = 0; s < 5; s++) {
-        if (!d->slot[s].cb || make_frame(d, s) != RS_OK) continue;
-        calls[n].cb = d->slot[s].cb;
-        calls[n].frame = A(d->slot[s].frame);
-        calls[n].len = (uint32_t)d->slot[s].frame_len;
-        calls[n++].user = d->slot[s].user;
+        if (!d->slot[s].cb) continue;
+        for (int i = 0; i < ns; i++) {
+            calls[n].cb = d->slot[s].cb; calls[n].user = d->slot[s].user; calls[n++].s = samples[i];
+        }
+        if (ns >= 0 || make_frame(d, s) != RS_OK) continue;
+        sample_t f = { A(d->slot[s].frame), (uint32_t)d->slot[s].frame_len, 1, d->v_fps > 0 ? d->frame_no / d->v_fps : 0 };
+        calls[n].cb = d->slot[s].cb; calls[n].user = d->slot[s].user; calls[n++].s = f;
     }
     d->frame_no++;
     UNLOCK();
-    for (int i = 0; i < n; i++) calls[i].cb(t, calls[i].frame, calls[i].len, 1, calls[i].user);
+    for (int i = 0; i < n; i++) calls[i].cb(calls[i].s.t, calls[i].s.data, calls[i].s.len, calls[i].s.key, calls[i].user);
 }
 
 static void *run_thread(void *arg)
@@ -373,17 +407,25 @@ API uint32_t AMESDK_STEP(uint32_t h, uint32_t steps)
     return RS_OK;
 }
 
+static void net_free(device_t *d, struct leave *leave);
+
 API uint32_t AMESDK_DESTROY(uint32_t h)
 {
+    struct leave leave = { 0 };
     ENTER(h);
     halt(d);
     for (int i = 0; i < MAX_DEV; i++)
         if (g_dev[i] == d) g_dev[i] = NULL;
+    net_free(d, &leave);
+    low_free(d->stream);
+    low_free(d->decoded);
     for (int s = 0; s < 5; s++) low_free(d->slot[s].frame);
-    for (int i = 0; i < d->nprops; i++) free(d->props[i].bytes);
+    for (int i = 0; i < d->nprops; i++) low_free(d->props[i].bytes);
     free(d->props);
     free(d);
-    LEAVE(RS_OK);
+    UNLOCK();
+    if (leave.cb) leave.cb(0, leave.user, 0x7F000001, leave.data);
+    return RS_OK;
 }
 
 /* ---- A3: input and format ---- */
@@ -609,14 +651,7 @@ API uint32_t AMESDK_SET_CUSTOM_PROPERTY_EX(uint32_t h, uint32_t prop, ADDR value
 {
     ENTER(h);
     if (!value && nbytes) LEAVE(RS_INVALID_PARAMETER);
-    prop_t *p = prop_find(d, K_CUSTOM_EX, 0, prop, 1);
-    uint8_t *bytes = p ? malloc(nbytes ? nbytes : 1) : NULL;
-    if (!bytes) LEAVE(RS_GENERAL);
-    memcpy(bytes, P(value), nbytes);
-    free(p->bytes);
-    p->bytes = bytes;
-    p->nbytes = nbytes;
-    LEAVE(RS_OK);
+    LEAVE(pbytes(d, K_CUSTOM_EX, 0, prop, P(value), nbytes) ? RS_OK : RS_GENERAL);
 }
 
 /* ---- A6: snapshots ---- */
@@ -833,7 +868,501 @@ API uint32_t AMESDK_DI_DEINTERLACE(uint32_t h, ADDR frame, uint32_t size)
     LEAVE(RS_OK);
 }
 
-/* ---- A14: memory helpers ---- */
+/* ---- A8: codec ---- */
+
+/* The stand-in codec (not H.264): a header, then the cropped frame's bytes. */
+#define CODEC_MARKER 0x43445453u   /* "SDTC" */
+#pragma pack(push, 1)
+typedef struct { uint32_t marker, cs, w, h; uint64_t ts; uint32_t key, layer; } codec_header_t;
+#pragma pack(pop)
+
+static uint32_t encode(device_t *d, ADDR src, uint32_t cs, uint32_t w, uint32_t h, uint32_t pitch, uint32_t cx,
+                       uint32_t cy, uint32_t cw, uint32_t ch, uint32_t force, uint64_t ts, ADDR *out, uint32_t *size,
+                       uint32_t *key)
+{
+    img_t img, crop;
+    if (!src || !out || !size) return RS_INVALID_PARAMETER;
+    uint32_t rs = img_read(&img, cs, P(src), w, h, pitch, g_full_range);
+    if (rs) return rs;
+    if (!cw || !ch) { cx = cy = 0; cw = w; ch = h; }
+    rs = img_scale(&img, cx, cy, cw, ch, &crop, cw, ch);
+    img_free(&img);
+    if (rs) return rs;
+    size_t len = frame_size(cs, cw, ch, 0);
+    uint8_t *stream = low_alloc(sizeof(codec_header_t) + len);
+    if (!stream) { img_free(&crop); return RS_GENERAL; }
+    codec_header_t hd = { CODEC_MARKER, cs, cw, ch, ts, 0, 0 };
+    hd.key = d->encoded == 0 || (d->venc.gop && d->encoded % d->venc.gop == 0) || force;
+    memcpy(stream, &hd, sizeof hd);
+    rs = img_write(&crop, cs, stream + sizeof hd, 0, g_full_range);
+    img_free(&crop);
+    if (rs) { low_free(stream); return rs; }
+    d->encoded++;
+    low_free(d->stream);
+    d->stream = stream;
+    *out = A(stream);
+    *size = (uint32_t)(sizeof hd + len);
+    if (key) *key = hd.key;
+    return RS_OK;
+}
+
+API uint32_t AMESDK_CODEC_ENCODE_EX(uint32_t h, ADDR src, uint32_t cs, uint32_t w, uint32_t hh, uint32_t pitch, uint32_t cx,
+                                    uint32_t cy, uint32_t cw, uint32_t ch, ADDR *out, uint32_t *size, uint32_t *key,
+                                    uint32_t force, uint32_t qp, uint64_t ts)
+{
+    ENTER(h);
+    LEAVE(encode(d, src, cs, w, hh, pitch, cx, cy, cw, ch, force, ts, out, size, key));
+}
+
+API uint32_t AMESDK_CODEC_ENCODE_FRAME(uint32_t h, ADDR src, uint32_t cs, uint32_t w, uint32_t hh, ADDR *out,
+                                       uint32_t *size, uint32_t *key, uint32_t force, uint64_t ts)
+{
+    ENTER(h);
+    LEAVE(encode(d, src, cs, w, hh, 0, 0, 0, 0, 0, force, ts, out, size, key));
+}
+
+/* Encodes a frame in the handle's video format, such as one its callback received. */
+API uint32_t AMESDK_CODEC_ENCODE_BUFFER(uint32_t h, ADDR src, uint32_t len, ADDR *out, uint32_t *size, uint64_t ts,
+                                        uint64_t *out_ts)
+{
+    ENTER(h);
+    if (len < frame_size(d->v_cs, d->v_w, d->v_h, 0)) LEAVE(RS_INVALID_PARAMETER);
+    if (out_ts) *out_ts = ts;
+    LEAVE(encode(d, src, d->v_cs, d->v_w, d->v_h, 0, 0, 0, 0, 0, 0, ts, out, size, NULL));
+}
+
+/* The header of a stand-in stream, or NULL when the bytes are not one. */
+static const codec_header_t *parse(ADDR stream, uint32_t len)
+{
+    const codec_header_t *hd = (const codec_header_t *)P(stream);
+    if (!stream || len < sizeof *hd || hd->marker != CODEC_MARKER) return NULL;
+    return len - sizeof *hd == frame_size(hd->cs, hd->w, hd->h, 0) ? hd : NULL;
+}
+
+API uint32_t AMESDK_CODEC_DECODE(uint32_t h, ADDR stream, uint32_t len, uint32_t key)
+{
+    ENTER(h);
+    const codec_header_t *hd = parse(stream, len);
+    if (!hd) LEAVE(RS_INVALID_PARAMETER);
+    uint8_t *frame = low_alloc(len - sizeof *hd);
+    if (!frame) LEAVE(RS_GENERAL);
+    memcpy(frame, hd + 1, len - sizeof *hd);
+    low_free(d->decoded);
+    d->decoded = frame;
+    slot_t a = d->slot[0];
+    UNLOCK();
+    if (a.cb) a.cb((double)hd->ts, A(frame), len - sizeof *hd, hd->key, a.user);
+    return RS_OK;
+}
+
+API uint32_t AMESDK_CODEC_DECODE_EX(uint32_t h, ADDR stream, uint32_t len, uint32_t key, ADDR dst, uint32_t *dst_size)
+{
+    ENTER(h);
+    const codec_header_t *hd = parse(stream, len);
+    if (!hd || !dst_size) LEAVE(RS_INVALID_PARAMETER);
+    uint32_t need = len - sizeof *hd, have = *dst_size;
+    *dst_size = need;
+    if (have < need || !dst) LEAVE(RS_NEED_MORE_DATA);
+    memcpy(P(dst), hd + 1, need);
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_CODEC_IS_HARDWARE_ACCELERATION_SUPPORT(uint32_t type)
+{
+    return type == 0 ? RS_OK : RS_NON_SUPPORT;
+}
+
+API uint32_t AMESDK_CODEC_GET_LAYER_ID(ADDR stream, uint32_t len, uint32_t *layer)
+{
+    const codec_header_t *hd = parse(stream, len);
+    if (!hd || !layer) return RS_INVALID_PARAMETER;
+    *layer = hd->layer;
+    return RS_OK;
+}
+
+/* ---- A9: network streaming, servers and clients meeting inside the process ---- */
+
+#define MAX_STREAMS 16
+#define QUEUE 64
+typedef struct { uint8_t *data; uint32_t len, key; uint64_t ts, seq; } nbuf_t;
+typedef struct { nbuf_t buf[QUEUE]; int count; uint64_t bytes; } queue_t;
+
+typedef struct net {
+    uint16_t port;                 /* non-zero: this handle serves */
+    queue_t video[MAX_STREAMS], audio[MAX_STREAMS];
+    uint64_t next_seq;
+    session_cb join, leave;
+    set_property_cb set;
+    get_property_cb get;
+    ADDR cb_data;
+    uint32_t server;               /* a client: the server joined, or 0 */
+    uint64_t delivered_seq;
+    uint8_t *copies[QUEUE];        /* a client's last delivered buffers */
+    char *property, *value;        /* a client's last property name and value */
+} net_t;
+
+static net_t *net_of(device_t *d)
+{
+    if (!d->net) d->net = calloc(1, sizeof(net_t));
+    return d->net;
+}
+
+/* The URL's user name and port, for a handle created on a URL such as rtsp://user@host:port/session. */
+static int parse_url(const char *url, char *user, size_t cap, uint16_t *port)
+{
+    const char *p = strstr(url, "://");
+    if (!p) return 0;
+    p += 3;
+    const char *slash = strchr(p, '/'), *at = strchr(p, '@');
+    if (!slash) slash = p + strlen(p);
+    *user = 0;
+    if (at && at < slash) {
+        size_t n = strcspn(p, ":@");
+        snprintf(user, cap, "%.*s", (int)n, p);
+        p = at + 1;
+    }
+    const char *colon = memchr(p, ':', slash - p);
+    *port = colon ? (uint16_t)atoi(colon + 1) : 554;
+    return 1;
+}
+
+static device_t *server_of(device_t *d)
+{
+    device_t *s = d->net ? dev_get(d->net->server) : NULL;
+    return s && s->net && s->net->port ? s : NULL;
+}
+
+static void net_free(device_t *d, struct leave *leave)
+{
+    net_t *n = d->net;
+    device_t *server = server_of(d);
+    if (!n) return;
+    if (server && server->net->leave) {
+        leave->cb = server->net->leave;
+        leave->data = server->net->cb_data;
+        uint16_t port;
+        parse_url(d->name, leave->user, sizeof leave->user, &port);
+    }
+    for (int s = 0; s < MAX_STREAMS; s++)
+        for (int i = 0; i < QUEUE; i++) { low_free(n->video[s].buf[i].data); low_free(n->audio[s].buf[i].data); }
+    for (int i = 0; i < QUEUE; i++) low_free(n->copies[i]);
+    low_free(n->property);
+    low_free(n->value);
+    free(n);
+}
+
+/* Pending buffers of the server's video stream 0 for a connected client; -1 when the handle has no
+ * source. The client keeps copies until its next delivery. */
+static int network_samples(device_t *d, sample_t *out, int max)
+{
+    device_t *server = server_of(d);
+    if (!server) return -1;
+    queue_t *q = &server->net->video[0];
+    int n = 0;
+    for (int i = 0; i < q->count && n < max; i++) {
+        nbuf_t *b = &q->buf[i];
+        if (b->seq < d->net->delivered_seq) continue;
+        low_free(d->net->copies[n]);
+        d->net->copies[n] = low_alloc(b->len + 1);
+        if (!d->net->copies[n]) break;
+        memcpy(d->net->copies[n], b->data, b->len);
+        sample_t smp = { A(d->net->copies[n]), b->len, b->key, (double)b->ts };
+        out[n++] = smp;
+        d->net->delivered_seq = b->seq + 1;
+    }
+    return n;
+}
+
+static int file_samples(device_t *d, sample_t *out, int max);
+
+static int source_samples(device_t *d, sample_t *out, int max)
+{
+    int n = network_samples(d, out, max);
+    return n >= 0 ? n : file_samples(d, out, max);
+}
+
+static uint32_t enqueue(device_t *d, int audio, uint32_t stream, ADDR buffer, uint32_t len, uint32_t key, uint64_t ts)
+{
+    net_t *n = net_of(d);
+    if (!n || stream >= MAX_STREAMS || (!buffer && len)) return RS_INVALID_PARAMETER;
+    queue_t *q = audio ? &n->audio[stream] : &n->video[stream];
+    if (q->count == QUEUE) {
+        q->bytes -= q->buf[0].len;
+        low_free(q->buf[0].data);
+        memmove(q->buf, q->buf + 1, (QUEUE - 1) * sizeof(nbuf_t));
+        q->count--;
+    }
+    nbuf_t *b = &q->buf[q->count];
+    b->data = low_alloc(len + 1);
+    if (!b->data) return RS_GENERAL;
+    memcpy(b->data, P(buffer), len);
+    b->len = len; b->key = key; b->ts = ts; b->seq = n->next_seq++;
+    q->count++;
+    q->bytes += len;
+    return RS_OK;
+}
+
+
+API uint32_t AMESDK_NETWORK_SET_VIDEO_STREAM_FORMAT(uint32_t h, uint32_t stream, uint32_t cs, uint32_t w, uint32_t hh,
+                                                    uint32_t bits, double fps, uint32_t bandwidth, uint32_t udp_port,
+                                                    uint32_t multicast, uint32_t low_latency)
+{
+    ENTER(h);
+    if (stream >= MAX_STREAMS) LEAVE(RS_INVALID_PARAMETER);
+    double v[] = { cs, w, hh, bits, fps, bandwidth, udp_port, multicast, low_latency };
+    for (uint32_t i = 0; i < sizeof v / sizeof *v; i++) pset(d, K_NET_VIDEO, stream, i, v[i]);
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_NETWORK_SET_AUDIO_STREAM_FORMAT(uint32_t h, uint32_t stream, uint32_t type, uint32_t ch, uint32_t bits,
+                                                    uint32_t rate, uint32_t bandwidth, uint32_t udp_port,
+                                                    uint32_t multicast, uint32_t low_latency)
+{
+    ENTER(h);
+    if (stream >= MAX_STREAMS) LEAVE(RS_INVALID_PARAMETER);
+    double v[] = { type, ch, bits, rate, bandwidth, udp_port, multicast, low_latency };
+    for (uint32_t i = 0; i < sizeof v / sizeof *v; i++) pset(d, K_NET_AUDIO, stream, i, v[i]);
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_NETWORK_SET_VIDEO_STREAM_BUFFER(uint32_t h, uint32_t stream, ADDR buffer, uint32_t len, uint32_t key,
+                                                    int64_t delay, uint64_t ts)
+{
+    ENTER(h);
+    LEAVE(enqueue(d, 0, stream, buffer, len, key, ts));
+}
+
+API uint32_t AMESDK_NETWORK_SET_VIDEO_STREAM_BUFFER_EX(uint32_t h, uint32_t stream, ADDR buffer, uint32_t len, uint32_t key,
+                                                       int64_t delay, uint64_t pts, uint64_t dts)
+{
+    ENTER(h);
+    LEAVE(enqueue(d, 0, stream, buffer, len, key, pts));
+}
+
+API uint32_t AMESDK_NETWORK_SET_AUDIO_STREAM_BUFFER(uint32_t h, uint32_t stream, ADDR buffer, uint32_t len, int64_t delay,
+                                                    uint64_t ts)
+{
+    ENTER(h);
+    LEAVE(enqueue(d, 1, stream, buffer, len, 1, ts));
+}
+
+API uint32_t AMESDK_NETWORK_SET_AUDIO_STREAM_BUFFER_EX(uint32_t h, uint32_t stream, uint32_t track, ADDR buffer,
+                                                       uint32_t len, int64_t delay, uint64_t ts)
+{
+    ENTER(h);
+    LEAVE(enqueue(d, 1, stream, buffer, len, 1, ts));
+}
+
+/* A media buffer (video and audio together) joins the stream's video queue. */
+API uint32_t AMESDK_NETWORK_SET_MEDIA_STREAM_BUFFER(uint32_t h, uint32_t stream, ADDR buffer, uint32_t len, int64_t delay,
+                                                    uint64_t ts)
+{
+    ENTER(h);
+    LEAVE(enqueue(d, 0, stream, buffer, len, 1, ts));
+}
+
+static uint32_t statistics(uint32_t h, int audio, uint32_t stream, uint32_t *bytes, uint32_t *frames, uint32_t *clients)
+{
+    ENTER(h);
+    net_t *n = net_of(d);
+    if (!n || stream >= MAX_STREAMS) LEAVE(RS_INVALID_PARAMETER);
+    queue_t *q = audio ? &n->audio[stream] : &n->video[stream];
+    *bytes = (uint32_t)q->bytes;
+    *frames = q->count;
+    *clients = 0;
+    for (int i = 0; i < MAX_DEV; i++)
+        if (g_dev[i] && g_dev[i]->net && g_dev[i]->net->server == h) (*clients)++;
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_NETWORK_GET_VIDEO_STREAM_STATISTICS(uint32_t h, uint32_t stream, uint32_t *bytes, uint32_t *frames,
+                                                        uint32_t *clients)
+{
+    return statistics(h, 0, stream, bytes, frames, clients);
+}
+
+API uint32_t AMESDK_NETWORK_GET_AUDIO_STREAM_STATISTICS(uint32_t h, uint32_t stream, uint32_t *bytes, uint32_t *frames,
+                                                        uint32_t *clients)
+{
+    return statistics(h, 1, stream, bytes, frames, clients);
+}
+
+API uint32_t AMESDK_NETWORK_GET_SESSION_NAME(uint32_t h, uint32_t stream, char **name)
+{
+    ENTER(h);
+    prop_t *p = prop_find(d, K_NET_SESSION, stream, 0, 0);
+    if (stream >= MAX_STREAMS || !name) LEAVE(RS_INVALID_PARAMETER);
+    if (!p) p = ptext(d, K_NET_SESSION, stream, 0, "");
+    if (!p) LEAVE(RS_GENERAL);
+    *name = (char *)p->bytes;
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_NETWORK_SET_SESSION_NAME(uint32_t h, uint32_t stream, const char *name)
+{
+    ENTER(h);
+    if (stream >= MAX_STREAMS || !name) LEAVE(RS_INVALID_PARAMETER);
+    LEAVE(ptext(d, K_NET_SESSION, stream, 0, name) ? RS_OK : RS_GENERAL);
+}
+
+enum { TEXT_ADAPTER, TEXT_SERVER_NAME, TEXT_USER, TEXT_PASSWORD, TEXT_ROOT_FOLDER, TEXT_SUB_FOLDER };
+
+API uint32_t AMESDK_NETWORK_SET_STREAMING_ADAPTER(uint32_t h, const char *adapter)
+{
+    ENTER(h);
+    LEAVE(ptext(d, K_NET_TEXT, 0, TEXT_ADAPTER, adapter) ? RS_OK : RS_GENERAL);
+}
+
+API uint32_t AMESDK_NETWORK_SET_SERVER_NAME(uint32_t h, const char *name)
+{
+    ENTER(h);
+    LEAVE(ptext(d, K_NET_TEXT, 0, TEXT_SERVER_NAME, name) ? RS_OK : RS_GENERAL);
+}
+
+API uint32_t AMESDK_NETWORK_SET_USER_ACCOUNT(uint32_t h, const char *user, const char *password)
+{
+    ENTER(h);
+    LEAVE(ptext(d, K_NET_TEXT, 0, TEXT_USER, user) && ptext(d, K_NET_TEXT, 0, TEXT_PASSWORD, password) ? RS_OK : RS_GENERAL);
+}
+
+API uint32_t AMESDK_NETWORK_SET_STREAMING_FOLDER(uint32_t h, const char *root, const char *sub, uint32_t duration,
+                                                 uint32_t resume, uint32_t playlist)
+{
+    ENTER(h);
+    if (!ptext(d, K_NET_TEXT, 0, TEXT_ROOT_FOLDER, root) || !ptext(d, K_NET_TEXT, 0, TEXT_SUB_FOLDER, sub)) LEAVE(RS_GENERAL);
+    LEAVE(pset(d, K_NET_FOLDER, 0, 0, duration) | pset(d, K_NET_FOLDER, 0, 1, resume) | pset(d, K_NET_FOLDER, 0, 2, playlist));
+}
+
+API uint32_t AMESDK_NETWORK_SET_STREAMING_PORT(uint32_t h, uint16_t port, uint32_t reclamation, uint16_t http_port)
+{
+    ENTER(h);
+    net_t *n = net_of(d);
+    if (!n) LEAVE(RS_GENERAL);
+    n->port = port;
+    LEAVE(pset(d, K_NET_PORT, 0, 0, reclamation) | pset(d, K_NET_PORT, 0, 1, http_port));
+}
+
+API uint32_t AMESDK_NETWORK_SET_PID(uint32_t h, uint32_t service, uint32_t network, uint32_t ts, uint32_t pmt,
+                                    uint32_t video, uint32_t audio, uint32_t video_codec, uint32_t audio_codec)
+{
+    ENTER(h);
+    uint32_t v[] = { service, network, ts, pmt, video, audio, video_codec, audio_codec }, rs = RS_OK;
+    for (uint32_t i = 0; i < 8; i++) rs |= pset(d, K_NET_PID, 0, i, v[i]);
+    LEAVE(rs);
+}
+
+API uint32_t AMESDK_NETWORK_SET_CALLBACK(uint32_t h, session_cb join, session_cb leave, set_property_cb set,
+                                         get_property_cb get, ADDR data)
+{
+    ENTER(h);
+    net_t *n = net_of(d);
+    if (!n) LEAVE(RS_GENERAL);
+    n->join = join; n->leave = leave; n->set = set; n->get = get; n->cb_data = data;
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_NETWORK_CONNECT_STREAMING_SERVER(uint32_t h, uint32_t protocol, uint32_t udp_port,
+                                                     uint32_t low_latency, uint32_t analyze, uint32_t probe)
+{
+    char user[256];
+    uint16_t port;
+    ENTER(h);
+    device_t *server = NULL;
+    net_t *n = net_of(d);
+    if (n && parse_url(d->name, user, sizeof user, &port))
+        for (int i = 0; i < MAX_DEV && !server; i++)
+            if (g_dev[i] && g_dev[i] != d && g_dev[i]->net && g_dev[i]->net->port == port) server = g_dev[i];
+    if (!server) LEAVE(RS_CONNECT_FAIL);
+    n->server = server->handle;
+    n->delivered_seq = 0;
+    session_cb join = server->net->join;
+    ADDR data = server->net->cb_data;
+    UNLOCK();
+    if (join) join(0, user, 0x7F000001, data);
+    return RS_OK;
+}
+
+/* A custom property of a server's own table, kept as "name\0value". */
+static prop_t *custom_find(device_t *d, const char *name)
+{
+    for (int i = 0; i < d->nprops; i++)
+        if (d->props[i].kind == K_NET_CUSTOM && !strcmp((char *)d->props[i].bytes, name)) return &d->props[i];
+    return NULL;
+}
+
+/* The server whose callbacks or table a handle's custom properties reach: a client's server, or the
+ * handle itself; NULL for a client that has joined none. */
+static device_t *property_owner(device_t *d)
+{
+    char user[256];
+    uint16_t port;
+    return parse_url(d->name, user, sizeof user, &port) ? server_of(d) : d;
+}
+
+API uint32_t AMESDK_NETWORK_SET_CUSTOM_PROPERTY(uint32_t h, const char *property, const char *value)
+{
+    ENTER(h);
+    device_t *owner = property_owner(d);
+    if (!property || !value) LEAVE(RS_INVALID_PARAMETER);
+    if (!owner) LEAVE(RS_CONNECT_FAIL);
+    if (owner != d && owner->net->set) {
+        set_property_cb set = owner->net->set;
+        ADDR data = owner->net->cb_data;
+        UNLOCK();
+        set(0, property, value, data);
+        return RS_OK;
+    }
+    size_t n = strlen(property), m = strlen(value);
+    char *pair = malloc(n + m + 2);
+    prop_t *p = custom_find(owner, property);
+    if (!pair) LEAVE(RS_GENERAL);
+    memcpy(pair, property, n + 1);
+    memcpy(pair + n + 1, value, m + 1);
+    p = p ? pbytes(owner, K_NET_CUSTOM, 0, p->prop, pair, (uint32_t)(n + m + 2))
+          : pbytes(owner, K_NET_CUSTOM, 0, owner->nprops, pair, (uint32_t)(n + m + 2));
+    free(pair);
+    LEAVE(p ? RS_OK : RS_GENERAL);
+}
+
+API uint32_t AMESDK_NETWORK_GET_CUSTOM_PROPERTY(uint32_t h, const char *property, char **value)
+{
+    ENTER(h);
+    device_t *owner = property_owner(d);
+    net_t *n = net_of(d);
+    char *got = NULL;
+    const char *answer = "";
+    if (!property || !value || !n) LEAVE(RS_INVALID_PARAMETER);
+    if (!owner) LEAVE(RS_CONNECT_FAIL);
+    if (owner != d && owner->net->get) {
+        get_property_cb get = owner->net->get;
+        ADDR data = owner->net->cb_data;
+        char *name = low_alloc(strlen(property) + 1);
+        if (!name) LEAVE(RS_GENERAL);
+        low_free(n->property);
+        n->property = strcpy(name, property);
+        UNLOCK();
+        got = get(0, A(name), data);
+        LOCK();
+        if (got) answer = got;
+    } else {
+        prop_t *p = custom_find(owner, property);
+        if (p) answer = (char *)p->bytes + strlen((char *)p->bytes) + 1;
+    }
+    low_free(n->value);
+    n->value = low_alloc(strlen(answer) + 1);
+    if (n->value) strcpy(n->value, answer);
+    free(got);
+    *value = n->value;
+    LEAVE(n->value ? RS_OK : RS_GENERAL);
+}
+
+/* ---- A10 to A12: recordings ---- */
+
+static int file_samples(device_t *d, sample_t *out, int max)
+{
+    return -1;
+}
+
 
 API uint64_t HELPER_OBJPTR(void *obj) { return (uint64_t)(uintptr_t)obj; }
 API ADDR HELPER_MALLOC(uint32_t size) { return A(low_alloc(size)); }
