@@ -10,7 +10,11 @@
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
+#include <dirent.h>
+#include <stddef.h>
+#include <sys/stat.h>
 #include <time.h>
+#include <unistd.h>
 
 #ifdef ADDR64
 typedef uint64_t ADDR;
@@ -69,11 +73,13 @@ typedef struct dev {
     uint64_t encoded;       /* frames encoded, for the GOP */
     uint8_t *stream, *decoded;
     struct net *net;
+    struct file *file;      /* a recording played or written */
 } device_t;
 
 /* A handle on a recording or a connected network client delivers its samples instead of the pattern. */
 typedef struct { ADDR data; uint32_t len, key; double t; } sample_t;
 static int source_samples(device_t *d, sample_t *out, int max);
+static void file_open(device_t *d);
 
 #define MAX_DEV 256
 static device_t *g_dev[MAX_DEV];
@@ -245,6 +251,7 @@ static uint32_t create(const char *name, uint32_t num, uint32_t type, const slot
     d->v_cs = CS_YUY2; d->v_w = 640; d->v_h = 480; d->v_bits = 16; d->v_fps = 30;
     d->a_ch = 2; d->a_bits = 16; d->a_rate = 48000;
     d->standard = 1;   /* NTSC_M */
+    file_open(d);
     LEAVE(d->handle);
 }
 
@@ -408,6 +415,7 @@ API uint32_t AMESDK_STEP(uint32_t h, uint32_t steps)
 }
 
 static void net_free(device_t *d, struct leave *leave);
+static void file_close(device_t *d);
 
 API uint32_t AMESDK_DESTROY(uint32_t h)
 {
@@ -417,6 +425,7 @@ API uint32_t AMESDK_DESTROY(uint32_t h)
     for (int i = 0; i < MAX_DEV; i++)
         if (g_dev[i] == d) g_dev[i] = NULL;
     net_free(d, &leave);
+    file_close(d);
     low_free(d->stream);
     low_free(d->decoded);
     for (int s = 0; s < 5; s++) low_free(d->slot[s].frame);
@@ -1358,11 +1367,793 @@ API uint32_t AMESDK_NETWORK_GET_CUSTOM_PROPERTY(uint32_t h, const char *property
 
 /* ---- A10 to A12: recordings ---- */
 
-static int file_samples(device_t *d, sample_t *out, int max)
+/* The stand-in's own container: a header, then records (kind, track, timestamp, key flag, length, and
+ * that many bytes). A sample's bytes start with its section (audio) or its section, motion, GPS and
+ * position data (video). */
+#define REC_MAGIC "SDREC01"
+enum { R_VFMT = 1, R_AFMT, R_VIDEO, R_AUDIO, R_META };
+typedef struct { uint32_t start_sample, stop_sample; uint64_t start_ts, stop_ts; uint32_t number; } section_t;
+typedef struct { uint32_t start_sample, stop_sample; uint64_t start_ts, stop_ts; uint8_t strength; } motion_t;
+typedef struct { uint32_t start_sample, stop_sample; uint64_t start_ts, stop_ts; double lon, lat, speed, angle; uint32_t valid; } gps_t;
+typedef struct { uint32_t start_sample, stop_sample; uint64_t start_ts, stop_ts; } pos_t;
+typedef struct { section_t section; motion_t motion; gps_t gps; pos_t pos; } vextra_t;
+typedef struct { uint32_t cs, w, h, bits; double fps; uint32_t flags, reserved; } vfmt_t;
+typedef struct { uint32_t type, ch, bits, rate; } afmt_t;
+typedef struct { char magic[8]; uint32_t whole, reserved; } file_head_t;
+typedef struct { uint32_t kind, track; uint64_t ts; uint32_t key, len; } rec_head_t;
+typedef struct { rec_head_t h; uint8_t *bytes; } record_t;
+
+typedef struct {
+    record_t *r;
+    int n, torn, whole;
+    long good_end;             /* the offset after the last whole record */
+} recording_t;
+
+static size_t extra_size(uint32_t kind)
 {
-    return -1;
+    return kind == R_VIDEO ? sizeof(vextra_t) : kind == R_AUDIO ? sizeof(section_t) : 0;
 }
 
+static void rec_free(recording_t *m)
+{
+    for (int i = 0; i < m->n; i++) free(m->r[i].bytes);
+    free(m->r);
+    memset(m, 0, sizeof *m);
+}
+
+static record_t *rec_add(recording_t *m, uint32_t kind, uint32_t track, uint64_t ts, uint32_t key,
+                         const void *extra, const void *data, uint32_t len)
+{
+    size_t x = extra_size(kind);
+    record_t *grown = realloc(m->r, (m->n + 1) * sizeof(record_t));
+    if (!grown) return NULL;
+    m->r = grown;
+    record_t *r = &m->r[m->n];
+    r->bytes = calloc(1, x + len + 1);
+    if (!r->bytes) return NULL;
+    if (x && extra) memcpy(r->bytes, extra, x);
+    if (len) memcpy(r->bytes + x, data, len);
+    rec_head_t h = { kind, track, ts, key, (uint32_t)(x + len) };
+    r->h = h;
+    m->n++;
+    return r;
+}
+
+/* Reads a recording; GENERAL when the file can't be read or isn't one. A torn last record is left out. */
+static uint32_t rec_load(const char *path, recording_t *m)
+{
+    file_head_t fh;
+    rec_head_t h;
+    memset(m, 0, sizeof *m);
+    FILE *f = path ? fopen(path, "rb") : NULL;
+    if (!f) return RS_GENERAL;
+    if (fread(&fh, sizeof fh, 1, f) != 1 || memcmp(fh.magic, REC_MAGIC, 8)) { fclose(f); return RS_GENERAL; }
+    m->whole = fh.whole;
+    m->good_end = sizeof fh;
+    size_t got;
+    while ((got = fread(&h, 1, sizeof h, f)) > 0) {
+        uint8_t *bytes = got == sizeof h ? calloc(1, h.len + 1) : NULL;
+        if (!bytes || fread(bytes, 1, h.len, f) != h.len) { free(bytes); m->torn = 1; break; }
+        record_t *grown = realloc(m->r, (m->n + 1) * sizeof(record_t));
+        if (!grown) { free(bytes); break; }
+        m->r = grown;
+        m->r[m->n].h = h;
+        m->r[m->n++].bytes = bytes;
+        m->good_end = ftell(f);
+    }
+    fclose(f);
+    return RS_OK;
+}
+
+static int rec_put(FILE *f, const record_t *r)
+{
+    return fwrite(&r->h, sizeof r->h, 1, f) == 1 && fwrite(r->bytes, 1, r->h.len, f) == r->h.len;
+}
+
+static void set_whole(FILE *f, uint32_t whole)
+{
+    fflush(f);
+    fseek(f, offsetof(file_head_t, whole), SEEK_SET);
+    fwrite(&whole, sizeof whole, 1, f);
+    fseek(f, 0, SEEK_END);
+    fflush(f);
+}
+
+static FILE *rec_create(const char *path)
+{
+    file_head_t fh = { REC_MAGIC, 0, 0 };
+    FILE *f = path && *path ? fopen(path, "w+b") : NULL;
+    if (f && fwrite(&fh, sizeof fh, 1, f) != 1) { fclose(f); f = NULL; }
+    return f;
+}
+
+/* Writes a whole recording. */
+static uint32_t rec_save(const char *path, const recording_t *m)
+{
+    FILE *f = rec_create(path);
+    int ok = f != NULL;
+    for (int i = 0; ok && i < m->n; i++) ok = rec_put(f, &m->r[i]);
+    if (f) { set_whole(f, 1); ok &= fclose(f) == 0; }
+    return ok ? RS_OK : RS_GENERAL;
+}
+
+static record_t *nth(recording_t *m, uint32_t kind, uint32_t track, uint32_t n)
+{
+    for (int i = 0; i < m->n; i++)
+        if (m->r[i].h.kind == kind && m->r[i].h.track == track && n-- == 0) return &m->r[i];
+    return NULL;
+}
+
+static uint32_t count(recording_t *m, uint32_t kind, uint32_t track)
+{
+    uint32_t n = 0;
+    for (int i = 0; i < m->n; i++) n += m->r[i].h.kind == kind && m->r[i].h.track == track;
+    return n;
+}
+
+/* The latest format record of a track. */
+static const void *format(recording_t *m, uint32_t kind, uint32_t track)
+{
+    const void *f = NULL;
+    for (int i = 0; i < m->n; i++)
+        if (m->r[i].h.kind == kind && m->r[i].h.track == track) f = m->r[i].bytes;
+    return f;
+}
+
+/* First and last timestamps of the samples of a kind (0 for all kinds). */
+static int span(recording_t *m, uint32_t kind, uint64_t *first, uint64_t *last)
+{
+    int any = 0;
+    for (int i = 0; i < m->n; i++) {
+        record_t *r = &m->r[i];
+        if (r->h.kind < R_VIDEO || (kind && r->h.kind != kind)) continue;
+        if (!any || r->h.ts < *first) *first = r->h.ts;
+        if (!any || r->h.ts > *last) *last = r->h.ts;
+        any = 1;
+    }
+    if (!any) *first = *last = 0;
+    return any;
+}
+
+typedef struct file {
+    recording_t m;
+    FILE *out;               /* a recording being written */
+    uint32_t id, cur, skip;
+    double rate;
+    uint8_t *map, *sample;   /* the last map and the last delivered sample */
+} file_t;
+
+static uint32_t g_next_file_id = 1;
+
+/* Opens the handle's name for playback when it is a recording. */
+static void file_open(device_t *d)
+{
+    recording_t m;
+    if (strstr(d->name, "://") || rec_load(d->name, &m) != RS_OK) return;
+    d->file = calloc(1, sizeof(file_t));
+    if (!d->file) { rec_free(&m); return; }
+    d->file->m = m;
+    d->file->id = g_next_file_id++;
+    d->file->rate = 1;
+}
+
+static void file_close(device_t *d)
+{
+    file_t *f = d->file;
+    if (!f) return;
+    if (f->out) { set_whole(f->out, 1); fclose(f->out); }
+    rec_free(&f->m);
+    low_free(f->map);
+    low_free(f->sample);
+    free(f);
+}
+
+/* The recording a handle writes: its name is a file path, created at the first write. */
+static file_t *writer(device_t *d)
+{
+    if (d->file) return d->file->out ? d->file : NULL;
+    if (!strchr(d->name, '/') && !strchr(d->name, '\\')) return NULL;
+    FILE *out = rec_create(d->name);
+    d->file = out ? calloc(1, sizeof(file_t)) : NULL;
+    if (!d->file) { if (out) fclose(out); return NULL; }
+    d->file->out = out;
+    d->file->id = g_next_file_id++;
+    d->file->rate = 1;
+    return d->file;
+}
+
+static uint32_t file_write(file_t *f, uint32_t kind, uint32_t track, uint64_t ts, uint32_t key, const void *extra,
+                           const void *data, uint32_t len)
+{
+    if (!f) return RS_NON_SUPPORT;
+    if (!data && len) return RS_INVALID_PARAMETER;
+    record_t *r = rec_add(&f->m, kind, track, ts, key, extra, data, len);
+    if (!r) return RS_GENERAL;
+    if (f->m.whole) { set_whole(f->out, 0); f->m.whole = 0; }
+    return rec_put(f->out, r) ? RS_OK : RS_GENERAL;
+}
+
+#define WRITER() file_t *f = writer(d); if (!f) LEAVE(RS_NON_SUPPORT)
+#define READER() file_t *f = d->file; if (!f) LEAVE(RS_NON_SUPPORT)
+
+static uint32_t set_video_format(uint32_t h, uint32_t track, uint32_t cs, uint32_t w, uint32_t hh, uint32_t bits, double fps, uint32_t flags)
+{
+    ENTER(h);
+    WRITER();
+    vfmt_t v = { cs, w, hh, bits, fps, flags, 0 };
+    LEAVE(file_write(f, R_VFMT, track, 0, 0, NULL, &v, sizeof v));
+}
+
+static uint32_t get_video_format(uint32_t h, uint32_t track, uint32_t *cs, uint32_t *w, uint32_t *hh, uint32_t *bits, double *fps, uint32_t *flags)
+{
+    ENTER(h);
+    READER();
+    const vfmt_t *v = format(&f->m, R_VFMT, track);
+    if (!v) LEAVE(RS_INVALID_PARAMETER);
+    *cs = v->cs; *w = v->w; *hh = v->h; *bits = v->bits; *fps = v->fps; *flags = v->flags;
+    LEAVE(RS_OK);
+}
+
+static uint32_t set_audio_format(uint32_t h, uint32_t track, uint32_t type, uint32_t ch, uint32_t bits, uint32_t rate)
+{
+    ENTER(h);
+    WRITER();
+    afmt_t a = { type, ch, bits, rate };
+    LEAVE(file_write(f, R_AFMT, track, 0, 0, NULL, &a, sizeof a));
+}
+
+static uint32_t get_audio_format(uint32_t h, uint32_t track, uint32_t *type, uint32_t *ch, uint32_t *bits, uint32_t *rate)
+{
+    ENTER(h);
+    READER();
+    const afmt_t *a = format(&f->m, R_AFMT, track);
+    if (!a) LEAVE(RS_INVALID_PARAMETER);
+    *type = a->type; *ch = a->ch; *bits = a->bits; *rate = a->rate;
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_FILE_SET_VIDEO_STREAM_FORMAT(uint32_t h, uint32_t cs, uint32_t w, uint32_t hh, uint32_t bits, double fps, uint32_t flags)
+{ return set_video_format(h, 0, cs, w, hh, bits, fps, flags); }
+API uint32_t AMESDK_FILE_SET_VIDEO_STREAM_FORMAT_EX(uint32_t h, uint32_t track, uint32_t cs, uint32_t w, uint32_t hh, uint32_t bits, double fps, uint32_t flags)
+{ return set_video_format(h, track, cs, w, hh, bits, fps, flags); }
+API uint32_t AMESDK_FILE_GET_VIDEO_STREAM_FORMAT(uint32_t h, uint32_t *cs, uint32_t *w, uint32_t *hh, uint32_t *bits, double *fps, uint32_t *flags)
+{ return get_video_format(h, 0, cs, w, hh, bits, fps, flags); }
+API uint32_t AMESDK_FILE_GET_VIDEO_STREAM_FORMAT_EX(uint32_t h, uint32_t track, uint32_t *cs, uint32_t *w, uint32_t *hh, uint32_t *bits, double *fps, uint32_t *flags)
+{ return get_video_format(h, track, cs, w, hh, bits, fps, flags); }
+API uint32_t AMESDK_FILE_SET_AUDIO_STREAM_FORMAT(uint32_t h, uint32_t type, uint32_t ch, uint32_t bits, uint32_t rate)
+{ return set_audio_format(h, 0, type, ch, bits, rate); }
+API uint32_t AMESDK_FILE_SET_AUDIO_STREAM_FORMAT_EX(uint32_t h, uint32_t track, uint32_t type, uint32_t ch, uint32_t bits, uint32_t rate)
+{ return set_audio_format(h, track, type, ch, bits, rate); }
+API uint32_t AMESDK_FILE_GET_AUDIO_STREAM_FORMAT(uint32_t h, uint32_t *type, uint32_t *ch, uint32_t *bits, uint32_t *rate)
+{ return get_audio_format(h, 0, type, ch, bits, rate); }
+API uint32_t AMESDK_FILE_GET_AUDIO_STREAM_FORMAT_EX(uint32_t h, uint32_t track, uint32_t *type, uint32_t *ch, uint32_t *bits, uint32_t *rate)
+{ return get_audio_format(h, track, type, ch, bits, rate); }
+
+API uint32_t AMESDK_FILE_SET_VIDEO_STREAM_BUFFER(uint32_t h, ADDR buffer, uint32_t len, uint32_t key, int64_t delay, uint64_t ts,
+                                                 const section_t *section, const motion_t *motion, const gps_t *gps, const pos_t *pos)
+{
+    ENTER(h);
+    WRITER();
+    vextra_t x;
+    memset(&x, 0, sizeof x);
+    if (section) x.section = *section;
+    if (motion) x.motion = *motion;
+    if (gps) x.gps = *gps;
+    if (pos) x.pos = *pos;
+    LEAVE(file_write(f, R_VIDEO, 0, ts, key, &x, P(buffer), len));
+}
+
+API uint32_t AMESDK_FILE_SET_VIDEO_STREAM_BUFFER_EX(uint32_t h, uint32_t track, ADDR buffer, uint32_t len, uint32_t key,
+                                                    int64_t delay, uint64_t pts, uint64_t dts)
+{
+    ENTER(h);
+    WRITER();
+    LEAVE(file_write(f, R_VIDEO, track, pts, key, NULL, P(buffer), len));
+}
+
+API uint32_t AMESDK_FILE_SET_AUDIO_STREAM_BUFFER(uint32_t h, ADDR buffer, uint32_t len, int64_t delay, uint64_t ts, const section_t *section)
+{
+    ENTER(h);
+    WRITER();
+    LEAVE(file_write(f, R_AUDIO, 0, ts, 1, section, P(buffer), len));
+}
+
+API uint32_t AMESDK_FILE_SET_AUDIO_STREAM_BUFFER_EX(uint32_t h, uint32_t track, ADDR buffer, uint32_t len, int64_t delay,
+                                                    uint64_t ts, const section_t *section)
+{
+    ENTER(h);
+    WRITER();
+    LEAVE(file_write(f, R_AUDIO, track, ts, 1, section, P(buffer), len));
+}
+
+API uint32_t AMESDK_FILE_SET_METADATA(uint32_t h, ADDR buffer, uint32_t len, int64_t delay, uint64_t ts)
+{
+    ENTER(h);
+    WRITER();
+    LEAVE(file_write(f, R_META, 0, ts, 0, NULL, P(buffer), len));
+}
+
+API uint32_t AMESDK_FILE_FLUSH(uint32_t h)
+{
+    ENTER(h);
+    WRITER();
+    set_whole(f->out, 1);
+    f->m.whole = 1;
+    LEAVE(RS_OK);
+}
+
+/* Copies sample n's bytes (after its section, motion, GPS and position data) into the caller's buffer. */
+static uint32_t get_buffer(uint32_t h, uint32_t kind, uint32_t track, uint32_t n, ADDR buffer, uint32_t *size, uint64_t *ts, uint32_t *key)
+{
+    ENTER(h);
+    READER();
+    record_t *r = nth(&f->m, kind, track, n);
+    if (!r) LEAVE(RS_INVALID_PARAMETER);
+    if (ts) *ts = r->h.ts;
+    if (key) *key = r->h.key;
+    if (!size) LEAVE(RS_OK);
+    uint32_t len = r->h.len - (uint32_t)extra_size(kind), have = *size;
+    *size = len;
+    if (have < len || !buffer) LEAVE(RS_NEED_MORE_DATA);
+    memcpy(P(buffer), r->bytes + extra_size(kind), len);
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_FILE_GET_VIDEO_STREAM_BUFFER(uint32_t h, uint32_t n, ADDR buffer, uint32_t *size)
+{ return get_buffer(h, R_VIDEO, 0, n, buffer, size, NULL, NULL); }
+API uint32_t AMESDK_FILE_GET_VIDEO_STREAM_BUFFER_EX(uint32_t h, uint32_t track, uint32_t n, ADDR buffer, uint32_t *size)
+{ return get_buffer(h, R_VIDEO, track, n, buffer, size, NULL, NULL); }
+API uint32_t AMESDK_FILE_GET_AUDIO_STREAM_BUFFER(uint32_t h, uint32_t n, ADDR buffer, uint32_t *size)
+{ return get_buffer(h, R_AUDIO, 0, n, buffer, size, NULL, NULL); }
+API uint32_t AMESDK_FILE_GET_AUDIO_STREAM_BUFFER_EX(uint32_t h, uint32_t track, uint32_t n, ADDR buffer, uint32_t *size)
+{ return get_buffer(h, R_AUDIO, track, n, buffer, size, NULL, NULL); }
+API uint32_t AMESDK_FILE_GET_VIDEO_STREAM_DATA(uint32_t h, uint32_t n, uint64_t *ts, uint32_t *key)
+{ return get_buffer(h, R_VIDEO, 0, n, 0, NULL, ts, key); }
+API uint32_t AMESDK_FILE_GET_VIDEO_STREAM_DATA_EX(uint32_t h, uint32_t track, uint32_t n, uint64_t *ts, uint32_t *key)
+{ return get_buffer(h, R_VIDEO, track, n, 0, NULL, ts, key); }
+API uint32_t AMESDK_FILE_GET_AUDIO_STREAM_DATA(uint32_t h, uint32_t n, uint64_t *ts)
+{ return get_buffer(h, R_AUDIO, 0, n, 0, NULL, ts, NULL); }
+API uint32_t AMESDK_FILE_GET_AUDIO_STREAM_DATA_EX(uint32_t h, uint32_t track, uint32_t n, uint64_t *ts)
+{ return get_buffer(h, R_AUDIO, track, n, 0, NULL, ts, NULL); }
+API uint32_t AMESDK_FILE_GET_METADATA(uint32_t h, uint32_t n, ADDR buffer, uint32_t *size, uint64_t *ts)
+{ return get_buffer(h, R_META, 0, n, buffer, size, ts, NULL); }
+
+/* A map: the timestamps (part < 0) or the structures at offset part of track 0's samples, with the
+ * count. Structures left empty are not recorded ones and stay out of the map. */
+static uint32_t get_map(uint32_t h, uint32_t kind, int part, size_t size, ADDR *map, uint32_t *n)
+{
+    ENTER(h);
+    READER();
+    uint32_t total = count(&f->m, kind, 0), k = 0;
+    static const uint8_t zeros[sizeof(gps_t)];
+    uint8_t *out = low_alloc(total * (part < 0 ? sizeof(uint64_t) : size) + 1);
+    if (!out) LEAVE(RS_GENERAL);
+    for (uint32_t i = 0; i < total; i++) {
+        record_t *r = nth(&f->m, kind, 0, i);
+        if (part < 0) memcpy(out + sizeof(uint64_t) * k++, &r->h.ts, sizeof(uint64_t));
+        else if (memcmp(r->bytes + part, zeros, size)) memcpy(out + size * k++, r->bytes + part, size);
+    }
+    low_free(f->map);
+    f->map = out;
+    *map = A(out);
+    *n = k;
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_FILE_GET_VIDEO_STREAM_TIMESTAMP_MAP(uint32_t h, ADDR *map, uint32_t *n)
+{ return get_map(h, R_VIDEO, -1, 0, map, n); }
+API uint32_t AMESDK_FILE_GET_AUDIO_STREAM_TIMESTAMP_MAP(uint32_t h, ADDR *map, uint32_t *n)
+{ return get_map(h, R_AUDIO, -1, 0, map, n); }
+API uint32_t AMESDK_FILE_GET_VIDEO_STREAM_SECTION_MAP(uint32_t h, ADDR *map, uint32_t *n)
+{ return get_map(h, R_VIDEO, offsetof(vextra_t, section), sizeof(section_t), map, n); }
+API uint32_t AMESDK_FILE_GET_AUDIO_STREAM_SECTION_MAP(uint32_t h, ADDR *map, uint32_t *n)
+{ return get_map(h, R_AUDIO, 0, sizeof(section_t), map, n); }
+API uint32_t AMESDK_FILE_GET_VIDEO_STREAM_MOTION_MAP(uint32_t h, ADDR *map, uint32_t *n)
+{ return get_map(h, R_VIDEO, offsetof(vextra_t, motion), sizeof(motion_t), map, n); }
+API uint32_t AMESDK_FILE_GET_VIDEO_STREAM_GPS_MAP(uint32_t h, ADDR *map, uint32_t *n)
+{ return get_map(h, R_VIDEO, offsetof(vextra_t, gps), sizeof(gps_t), map, n); }
+API uint32_t AMESDK_FILE_GET_VIDEO_STREAM_POS_MAP(uint32_t h, ADDR *map, uint32_t *n)
+{ return get_map(h, R_VIDEO, offsetof(vextra_t, pos), sizeof(pos_t), map, n); }
+
+API uint32_t AMESDK_FILE_GET_PHYSICAL_OBJECT(uint32_t h, ADDR *object)
+{
+    ENTER(h);
+    READER();
+    *object = f->id;
+    LEAVE(RS_OK);
+}
+
+/* Length and position are in the recording's timestamp units, from its first video sample. */
+API uint32_t AMESDK_FILE_GET_MEDIA_LENGTH(uint32_t h, int64_t *length, uint32_t units)
+{
+    ENTER(h);
+    READER();
+    uint64_t first, last;
+    span(&f->m, R_VIDEO, &first, &last);
+    *length = (int64_t)(last - first);
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_FILE_GET_MEDIA_POSITION(uint32_t h, int64_t *position, uint32_t units)
+{
+    ENTER(h);
+    READER();
+    uint64_t first, last;
+    record_t *r = nth(&f->m, R_VIDEO, 0, f->cur);
+    span(&f->m, R_VIDEO, &first, &last);
+    *position = r ? (int64_t)(r->h.ts - first) : (int64_t)(last - first);
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_FILE_SET_MEDIA_POSITION(uint32_t h, int64_t position, uint32_t units)
+{
+    ENTER(h);
+    READER();
+    uint64_t first, last;
+    span(&f->m, R_VIDEO, &first, &last);
+    record_t *r;
+    for (uint32_t i = 0; (r = nth(&f->m, R_VIDEO, 0, i)) != NULL; i++)
+        if ((int64_t)(r->h.ts - first) >= position) { f->cur = i; LEAVE(RS_OK); }
+    LEAVE(RS_INVALID_PARAMETER);
+}
+
+API uint32_t AMESDK_FILE_SEEK(uint32_t h, int32_t seeks)
+{
+    ENTER(h);
+    READER();
+    int64_t to = (int64_t)f->cur + seeks;
+    if (to < 0 || to >= count(&f->m, R_VIDEO, 0)) LEAVE(RS_INVALID_PARAMETER);
+    f->cur = (uint32_t)to;
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_FILE_GET_MEDIA_PLAYBACK_RATE(uint32_t h, double *rate) { ENTER(h); READER(); *rate = f->rate; LEAVE(RS_OK); }
+API uint32_t AMESDK_FILE_SET_MEDIA_PLAYBACK_RATE(uint32_t h, double rate) { ENTER(h); READER(); f->rate = rate; LEAVE(RS_OK); }
+API uint32_t AMESDK_FILE_GET_MEDIA_PLAYBACK_SKIP_MODE(uint32_t h, uint32_t *mode) { ENTER(h); READER(); *mode = f->skip; LEAVE(RS_OK); }
+API uint32_t AMESDK_FILE_SET_MEDIA_PLAYBACK_SKIP_MODE(uint32_t h, uint32_t mode) { ENTER(h); READER(); f->skip = mode; LEAVE(RS_OK); }
+
+API uint32_t AMESDK_GPS_GET_DATA(uint32_t h, double *lon, double *lat, double *speed, double *angle, uint32_t *valid)
+{
+    ENTER(h);
+    READER();
+    record_t *r = nth(&f->m, R_VIDEO, 0, f->cur);
+    if (!r) LEAVE(RS_INVALID_PARAMETER);
+    const gps_t *g = &((const vextra_t *)r->bytes)->gps;
+    *lon = g->lon; *lat = g->lat; *speed = g->speed; *angle = g->angle; *valid = g->valid;
+    LEAVE(RS_OK);
+}
+
+/* A playing recording delivers its next video sample at each frame. */
+static int file_samples(device_t *d, sample_t *out, int max)
+{
+    file_t *f = d->file;
+    if (!f || f->out) return -1;
+    record_t *r = nth(&f->m, R_VIDEO, 0, f->cur);
+    if (!r || !max) return 0;
+    uint32_t len = r->h.len - sizeof(vextra_t);
+    low_free(f->sample);
+    f->sample = low_alloc(len + 1);
+    if (!f->sample) return 0;
+    memcpy(f->sample, r->bytes + sizeof(vextra_t), len);
+    sample_t s = { A(f->sample), len, r->h.key, (double)r->h.ts };
+    out[0] = s;
+    f->cur++;
+    return 1;
+}
+
+/* ---- A12: managing recordings ---- */
+
+#pragma pack(push, 1)
+typedef struct {
+    char name[260];
+    uint64_t size, start, stop, video_start, video_stop, audio_start, audio_stop;
+    uint32_t video_frames, cs, w, h, bits;
+    double fps;
+    uint32_t flags, motion_ratio, audio_frames, channels, audio_bits, rate, samples_per_buffer, reserved;
+} file_info_t;
+#pragma pack(pop)
+_Static_assert(sizeof(file_info_t) == 376, "AMESDK_FILE_INFO is 376 bytes");
+
+typedef struct { uint32_t id; int n; char (*paths)[1024]; uint64_t *first; } info_list_t;
+static info_list_t *g_lists[64];
+static uint32_t g_next_list = 1;
+
+static info_list_t *list_get(ADDR id)
+{
+    for (int i = 0; id && i < 64; i++)
+        if (g_lists[i] && g_lists[i]->id == id) return g_lists[i];
+    return NULL;
+}
+
+static uint32_t self_repair(const char *path)
+{
+    recording_t m;
+    uint32_t rs = rec_load(path, &m);
+    if (rs) return rs;
+    if (m.torn && truncate(path, m.good_end)) rs = RS_GENERAL;
+    FILE *f = rs ? NULL : fopen(path, "r+b");
+    if (f) { set_whole(f, 1); fclose(f); }
+    rec_free(&m);
+    return rs;
+}
+
+/* Fills a list with the recordings in a folder whose first-to-last timestamps meet the span, oldest first. */
+static uint32_t list_fill(info_list_t *l, const char *dir, uint64_t start, uint64_t stop, uint32_t repair)
+{
+    DIR *dd = dir ? opendir(dir) : NULL;
+    struct dirent *e;
+    if (!dd) return RS_GENERAL;
+    l->n = 0;
+    while ((e = readdir(dd)) != NULL) {
+        char path[1024];
+        recording_t m;
+        uint64_t first, last;
+        snprintf(path, sizeof path, "%s/%s", dir, e->d_name);
+        if (rec_load(path, &m) != RS_OK) continue;
+        if (m.torn && repair) self_repair(path);
+        int any = span(&m, 0, &first, &last);
+        rec_free(&m);
+        if (!any || first > stop || last < start) continue;
+        char (*paths)[1024] = realloc(l->paths, (l->n + 1) * sizeof *paths);
+        uint64_t *firsts = paths ? realloc(l->first, (l->n + 1) * sizeof *firsts) : NULL;
+        if (paths) l->paths = paths;
+        if (!firsts) break;
+        l->first = firsts;
+        int i = l->n++;
+        for (; i > 0 && l->first[i - 1] > first; i--) {
+            memcpy(l->paths[i], l->paths[i - 1], sizeof *paths);
+            l->first[i] = l->first[i - 1];
+        }
+        memcpy(l->paths[i], path, sizeof *paths);
+        l->first[i] = first;
+    }
+    closedir(dd);
+    return RS_OK;
+}
+
+#define PROGRESS(p) if (p) *(p) = 100
+
+API ADDR AMESDK_FILE_GET_FILE_INFO_LIST(const char *dir, uint64_t start, uint64_t stop, uint32_t repair,
+                                        uint32_t *search_progress, uint32_t *repair_progress)
+{
+    LOCK();
+    int i = 0;
+    while (i < 64 && g_lists[i]) i++;
+    info_list_t *l = i < 64 ? calloc(1, sizeof(info_list_t)) : NULL;
+    if (!l) LEAVE(0);
+    if (list_fill(l, dir, start, stop, repair)) { free(l->paths); free(l->first); free(l); LEAVE(0); }
+    l->id = g_next_list++;
+    g_lists[i] = l;
+    PROGRESS(search_progress);
+    PROGRESS(repair_progress);
+    LEAVE(l->id);
+}
+
+API uint32_t AMESDK_FILE_UPDATE_FILE_INFO_LIST(ADDR list, const char *dir, uint64_t start, uint64_t stop, uint32_t repair,
+                                               uint32_t *search_progress, uint32_t *repair_progress)
+{
+    LOCK();
+    info_list_t *l = list_get(list);
+    if (!l) LEAVE(RS_INVALID_DEVICE);
+    PROGRESS(search_progress);
+    PROGRESS(repair_progress);
+    LEAVE(list_fill(l, dir, start, stop, repair));
+}
+
+API uint32_t AMESDK_FILE_FREE_FILE_INFO_LIST(ADDR list)
+{
+    LOCK();
+    info_list_t *l = list_get(list);
+    if (!l) LEAVE(RS_INVALID_DEVICE);
+    for (int i = 0; i < 64; i++)
+        if (g_lists[i] == l) g_lists[i] = NULL;
+    free(l->paths);
+    free(l->first);
+    free(l);
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_FILE_GET_FILE_INFO_LIST_SIZE(ADDR list, uint32_t *size)
+{
+    LOCK();
+    info_list_t *l = list_get(list);
+    if (!l) LEAVE(RS_INVALID_DEVICE);
+    *size = l->n;
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_FILE_GET_FILE_INFO_LIST_ELEMENT(ADDR list, uint32_t index, file_info_t *info)
+{
+    recording_t m;
+    struct stat st;
+    LOCK();
+    info_list_t *l = list_get(list);
+    if (!l) LEAVE(RS_INVALID_DEVICE);
+    if (index >= (uint32_t)l->n) LEAVE(RS_GENERAL);
+    const char *path = l->paths[index];
+    if (rec_load(path, &m) || stat(path, &st)) LEAVE(RS_GENERAL);
+    memset(info, 0, sizeof *info);
+    snprintf(info->name, sizeof info->name, "%s", path);
+    info->size = st.st_size;
+    span(&m, 0, &info->start, &info->stop);
+    span(&m, R_VIDEO, &info->video_start, &info->video_stop);
+    span(&m, R_AUDIO, &info->audio_start, &info->audio_stop);
+    info->video_frames = count(&m, R_VIDEO, 0);
+    info->audio_frames = count(&m, R_AUDIO, 0);
+    const vfmt_t *v = format(&m, R_VFMT, 0);
+    const afmt_t *a = format(&m, R_AFMT, 0);
+    if (v) { info->cs = v->cs; info->w = v->w; info->h = v->h; info->bits = v->bits; info->fps = v->fps; info->flags = v->flags; }
+    if (a) { info->channels = a->ch; info->audio_bits = a->bits; info->rate = a->rate; }
+    uint32_t moving = 0;
+    for (uint32_t i = 0; i < info->video_frames; i++) moving += ((vextra_t *)nth(&m, R_VIDEO, 0, i)->bytes)->motion.strength > 0;
+    if (info->video_frames) info->motion_ratio = 100 * moving / info->video_frames;
+    record_t *first_audio = nth(&m, R_AUDIO, 0, 0);
+    if (a && first_audio && a->ch * a->bits >= 8)
+        info->samples_per_buffer = (first_audio->h.len - sizeof(section_t)) / (a->ch * a->bits / 8);
+    rec_free(&m);
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_FILE_DELETE_THE_OLDEST_FILE(ADDR list)
+{
+    LOCK();
+    info_list_t *l = list_get(list);
+    if (!l) LEAVE(RS_INVALID_DEVICE);
+    if (!l->n || remove(l->paths[0])) LEAVE(RS_GENERAL);
+    l->n--;
+    memmove(l->paths, l->paths + 1, l->n * sizeof *l->paths);
+    memmove(l->first, l->first + 1, l->n * sizeof *l->first);
+    LEAVE(RS_OK);
+}
+
+/* Copies the formats (when the writer has none) and the samples in the span, up to max_size bytes. */
+static uint32_t copy_span(file_t *to, recording_t *from, uint64_t start, uint64_t stop, uint64_t max_size)
+{
+    uint32_t rs = RS_OK;
+    int has_format = 0;
+    for (int i = 0; i < to->m.n; i++) has_format |= to->m.r[i].h.kind < R_VIDEO;
+    for (int i = 0; !rs && i < from->n; i++) {
+        record_t *r = &from->r[i];
+        if (r->h.kind < R_VIDEO ? has_format : r->h.ts < start || r->h.ts > stop) continue;
+        if (max_size && (uint64_t)ftell(to->out) + sizeof r->h + r->h.len > max_size) break;
+        size_t x = extra_size(r->h.kind);
+        rs = file_write(to, r->h.kind, r->h.track, r->h.ts, r->h.key, r->bytes, r->bytes + x, r->h.len - (uint32_t)x);
+    }
+    return rs;
+}
+
+typedef struct { uint32_t id; file_t f; } export_t;
+static export_t *g_exports[64];
+
+API ADDR AMESDK_FILE_EXPORT_START(const char *src_dir, const char *dst_dir, uint64_t start, uint64_t stop, uint64_t max_size,
+                                  uint32_t *progress, ADDR *aac)
+{
+    char path[1024];
+    info_list_t l = { 0 };
+    LOCK();
+    int i = 0;
+    while (i < 64 && g_exports[i]) i++;
+    if (!dst_dir || i == 64 || list_fill(&l, src_dir, start, stop, 0)) LEAVE(0);
+    snprintf(path, sizeof path, "%s/export-%llu-%llu.rec", dst_dir, (unsigned long long)start, (unsigned long long)stop);
+    export_t *e = calloc(1, sizeof(export_t));
+    if (e) e->f.out = rec_create(path);
+    for (int k = 0; e && e->f.out && k < l.n; k++) {
+        recording_t m;
+        if (rec_load(l.paths[k], &m) == RS_OK) { copy_span(&e->f, &m, start, stop, max_size); rec_free(&m); }
+    }
+    free(l.paths);
+    free(l.first);
+    if (!e || !e->f.out) { free(e); LEAVE(0); }
+    e->id = g_next_list++;
+    g_exports[i] = e;
+    PROGRESS(progress);
+    if (aac) *aac = 0;
+    LEAVE(e->id);
+}
+
+static export_t *export_get(ADDR id)
+{
+    for (int i = 0; id && i < 64; i++)
+        if (g_exports[i] && g_exports[i]->id == id) return g_exports[i];
+    return NULL;
+}
+
+API uint32_t AMESDK_FILE_EXPORT_COPY(ADDR export, uint32_t h, uint64_t start, uint64_t stop, uint32_t flush, ADDR aac)
+{
+    LOCK();
+    export_t *e = export_get(export);
+    device_t *d = dev_get(h);
+    if (!e || !d || !d->file) LEAVE(RS_INVALID_DEVICE);
+    uint32_t rs = copy_span(&e->f, &d->file->m, start, stop, 0);
+    if (flush) fflush(e->f.out);
+    LEAVE(rs);
+}
+
+API uint32_t AMESDK_FILE_EXPORT_STOP(ADDR export, ADDR aac)
+{
+    LOCK();
+    export_t *e = export_get(export);
+    if (!e) LEAVE(RS_INVALID_DEVICE);
+    for (int i = 0; i < 64; i++)
+        if (g_exports[i] == e) g_exports[i] = NULL;
+    set_whole(e->f.out, 1);
+    uint32_t rs = fclose(e->f.out) ? RS_GENERAL : RS_OK;
+    rec_free(&e->f.m);
+    free(e);
+    LEAVE(rs);
+}
+
+API uint32_t AMESDK_FILE_EXPORT(uint32_t h, uint64_t start, uint64_t stop, const char *path)
+{
+    ENTER(h);
+    READER();
+    file_t to;
+    memset(&to, 0, sizeof to);
+    to.out = rec_create(path);
+    if (!to.out) LEAVE(RS_INVALID_PARAMETER);
+    uint32_t rs = copy_span(&to, &f->m, start, stop, 0);
+    set_whole(to.out, 1);
+    if (fclose(to.out)) rs = RS_GENERAL;
+    rec_free(&to.m);
+    LEAVE(rs);
+}
+
+API uint32_t AMESDK_FILE_DIAGNOSIS(const char *path, uint32_t *healthy, uint32_t *indexed)
+{
+    recording_t m;
+    uint32_t rs = rec_load(path, &m);
+    if (rs) return rs;
+    *healthy = !m.torn;
+    *indexed = m.whole != 0;
+    rec_free(&m);
+    return RS_OK;
+}
+
+API uint32_t AMESDK_FILE_SELF_REPAIR(const char *path, uint32_t *progress)
+{
+    PROGRESS(progress);
+    return self_repair(path);
+}
+
+/* Writes the readable records of a recording to a new whole one. */
+static uint32_t restore(const char *src, const char *dst, uint32_t *progress)
+{
+    recording_t m;
+    uint32_t rs = rec_load(src, &m);
+    if (rs) return rs;
+    rs = rec_save(dst, &m);
+    rec_free(&m);
+    PROGRESS(progress);
+    return rs;
+}
+
+API uint32_t AMESDK_FILE_REPAIR(const char *src, const char *dst, uint32_t *progress) { return restore(src, dst, progress); }
+API uint32_t AMESDK_FILE_STD_RESTORE(const char *src, const char *dst, uint32_t *progress) { return restore(src, dst, progress); }
+
+/* The front recording, then the back one's samples with their timestamps moved to follow it. */
+API uint32_t AMESDK_MERGE_FLV_FILES(const char *front, const char *back, const char *merged)
+{
+    recording_t a, b;
+    uint64_t a_first, a_last, b_first, b_last;
+    if (rec_load(front, &a)) return RS_GENERAL;
+    if (rec_load(back, &b)) { rec_free(&a); return RS_GENERAL; }
+    int any = span(&a, 0, &a_first, &a_last);
+    span(&b, 0, &b_first, &b_last);
+    uint64_t shift = any ? a_last + 1 - b_first : 0;
+    uint32_t rs = RS_OK;
+    for (int i = 0; !rs && i < b.n; i++) {
+        record_t *r = &b.r[i];
+        if (r->h.kind < R_VIDEO) continue;
+        size_t x = extra_size(r->h.kind);
+        if (!rec_add(&a, r->h.kind, r->h.track, r->h.ts + shift, r->h.key, r->bytes, r->bytes + x, r->h.len - (uint32_t)x)) rs = RS_GENERAL;
+    }
+    if (!rs) rs = rec_save(merged, &a);
+    rec_free(&a);
+    rec_free(&b);
+    return rs;
+}
+
+/* ---- A14: memory helpers ---- */
 
 API uint64_t HELPER_OBJPTR(void *obj) { return (uint64_t)(uintptr_t)obj; }
 API ADDR HELPER_MALLOC(uint32_t size) { return A(low_alloc(size)); }
