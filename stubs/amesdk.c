@@ -2153,6 +2153,195 @@ API uint32_t AMESDK_MERGE_FLV_FILES(const char *front, const char *back, const c
     return rs;
 }
 
+/* ---- A13: on-screen display ---- */
+
+/* A blender holds numbered objects, each an RGBA picture at a position. Text is measured, not drawn. */
+typedef struct { uint32_t num; int x, y, transparent; img_t img; } osd_t;
+typedef struct { ADDR id; int n; osd_t *obj; } blender_t;
+static blender_t *g_blenders[64];
+
+static blender_t *blender_get(ADDR id)
+{
+    for (int i = 0; id && i < 64; i++)
+        if (g_blenders[i] && g_blenders[i]->id == id) return g_blenders[i];
+    return NULL;
+}
+
+#define BLENDER(b) LOCK(); blender_t *bl = blender_get(b); if (!bl) LEAVE(RS_INVALID_DEVICE)
+
+API uint32_t AMESDK_CREATE_OSD_ALPHA_BLENDER(ADDR *blender)
+{
+    LOCK();
+    int i = 0;
+    while (i < 64 && g_blenders[i]) i++;
+    blender_t *bl = i < 64 && blender ? calloc(1, sizeof(blender_t)) : NULL;
+    if (!bl) LEAVE(RS_GENERAL);
+    bl->id = g_next_list++;
+    g_blenders[i] = bl;
+    *blender = bl->id;
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_DESTROY_OSD_BLENDER(ADDR b)
+{
+    BLENDER(b);
+    for (int i = 0; i < 64; i++)
+        if (g_blenders[i] == bl) g_blenders[i] = NULL;
+    for (int i = 0; i < bl->n; i++) img_free(&bl->obj[i].img);
+    free(bl->obj);
+    free(bl);
+    LEAVE(RS_OK);
+}
+
+/* Puts an object under its number, replacing one there, keeping the objects in number order. */
+static uint32_t osd_put(blender_t *bl, uint32_t num, int x, int y, uint32_t transparent, img_t img)
+{
+    int i = 0;
+    while (i < bl->n && bl->obj[i].num < num) i++;
+    if (i < bl->n && bl->obj[i].num == num) img_free(&bl->obj[i].img);
+    else {
+        osd_t *grown = realloc(bl->obj, (bl->n + 1) * sizeof(osd_t));
+        if (!grown) { img_free(&img); return RS_GENERAL; }
+        bl->obj = grown;
+        memmove(bl->obj + i + 1, bl->obj + i, (bl->n - i) * sizeof(osd_t));
+        bl->n++;
+    }
+    osd_t o = { num, x, y, transparent > 255 ? 255 : (int)transparent, img };
+    bl->obj[i] = o;
+    return RS_OK;
+}
+
+API uint32_t AMESDK_OSD_MOVE_OBJ(ADDR b, uint32_t num, uint32_t x, uint32_t y)
+{
+    BLENDER(b);
+    for (int i = 0; i < bl->n; i++)
+        if (bl->obj[i].num == num) { bl->obj[i].x = (int)x; bl->obj[i].y = (int)y; LEAVE(RS_OK); }
+    LEAVE(RS_INVALID_PARAMETER);
+}
+
+/* Characters of UTF-8 (Mono's ANSI) or UTF-16 text. */
+static uint32_t chars8(const char *s)
+{
+    uint32_t n = 0;
+    for (; s && *s; s++) n += ((uint8_t)*s & 0xC0) != 0x80;
+    return n;
+}
+
+static uint32_t chars16(const uint16_t *s)
+{
+    uint32_t n = 0;
+    for (; s && *s; s++) n += (*s & 0xFC00) != 0xDC00;
+    return n;
+}
+
+/* The boundary of text: 0.6 x size a character by 1.2 x size. */
+static void boundary(uint32_t chars, uint32_t size, uint32_t *w, uint32_t *h)
+{
+    *w = (uint32_t)lround(0.6 * size * chars);
+    *h = (uint32_t)lround(1.2 * size);
+}
+
+static uint32_t text_boundary(ADDR b, uint32_t chars, uint32_t size, uint32_t *w, uint32_t *h)
+{
+    BLENDER(b);
+    if (!w || !h) LEAVE(RS_INVALID_PARAMETER);
+    boundary(chars, size, w, h);
+    LEAVE(RS_OK);
+}
+
+API uint32_t AMESDK_OSD_GET_TEXT_BOUNDARY(ADDR b, uint32_t num, const char *text, const char *font, uint32_t style,
+                                         uint32_t size, uint32_t *w, uint32_t *h)
+{
+    return text_boundary(b, chars8(text), size, w, h);
+}
+
+API uint32_t AMESDK_OSD_GET_TEXT_BOUNDARY_W(ADDR b, uint32_t num, const uint16_t *text, const uint16_t *font, uint32_t style,
+                                           uint32_t size, uint32_t *w, uint32_t *h)
+{
+    return text_boundary(b, chars16(text), size, w, h);
+}
+
+/* A text object: its rectangle (the text's boundary when zero) in the background colour, with a border. */
+static uint32_t set_text(ADDR b, uint32_t num, int x, int y, int w, int h, const void *text, int wide, uint32_t size,
+                         uint32_t background, uint32_t border, uint32_t border_width, uint32_t transparent)
+{
+    img_t img;
+    BLENDER(b);
+    uint32_t bw = 0, bh = 0;
+    if (w <= 0 || h <= 0) boundary(wide ? chars16(text) : chars8(text), size, &bw, &bh);
+    if (!img_new(&img, w > 0 ? w : (int)bw, h > 0 ? h : (int)bh, 0)) LEAVE(RS_INVALID_PARAMETER);
+    img_fill(&img, background, 0);
+    uint8_t edge[4] = { border >> 16, border >> 8, border, 255 };
+    for (int j = 0; j < img.h; j++)
+        for (int i = 0; i < img.w; i++)
+            if ((uint32_t)i < border_width || (uint32_t)j < border_width || (uint32_t)(img.w - 1 - i) < border_width || (uint32_t)(img.h - 1 - j) < border_width)
+                memcpy(img.px + 4 * ((size_t)j * img.w + i), edge, 4);
+    LEAVE(osd_put(bl, num, x, y, transparent, img));
+}
+
+API uint32_t AMESDK_OSD_SET_TEXT(ADDR b, uint32_t num, int x, int y, int w, int h, const char *text, const char *font,
+                                 uint32_t style, uint32_t size, uint32_t color, uint32_t background, uint32_t border,
+                                 uint32_t border_width, uint32_t transparent, uint32_t text_x, uint32_t text_y, uint32_t align)
+{
+    return set_text(b, num, x, y, w, h, text, 0, size, background, border, border_width, transparent);
+}
+
+API uint32_t AMESDK_OSD_SET_TEXT_W(ADDR b, uint32_t num, int x, int y, int w, int h, const uint16_t *text, const uint16_t *font,
+                                   uint32_t style, uint32_t size, uint32_t color, uint32_t background, uint32_t border,
+                                   uint32_t border_width, uint32_t transparent, uint32_t text_x, uint32_t text_y, uint32_t align)
+{
+    return set_text(b, num, x, y, w, h, text, 1, size, background, border, border_width, transparent);
+}
+
+/* Scales a picture into the object's rectangle (its own size when zero) and puts it. */
+static uint32_t put_scaled(blender_t *bl, uint32_t num, int x, int y, int w, int h, uint32_t transparent, img_t *img)
+{
+    img_t scaled;
+    uint32_t rs = img_scale(img, 0, 0, img->w, img->h, &scaled, w > 0 ? w : img->w, h > 0 ? h : img->h);
+    img_free(img);
+    return rs ? rs : osd_put(bl, num, x, y, transparent, scaled);
+}
+
+API uint32_t AMESDK_OSD_SET_PICTURE(ADDR b, uint32_t num, int x, int y, int w, int h, const char *path, uint32_t transparent)
+{
+    img_t img;
+    BLENDER(b);
+    if (img_load(&img, path)) LEAVE(RS_GENERAL);
+    LEAVE(put_scaled(bl, num, x, y, w, h, transparent, &img));
+}
+
+API uint32_t AMESDK_OSD_SET_BUFFER(ADDR b, uint32_t num, int x, int y, int w, int h, uint32_t cs, ADDR frame, uint32_t fw,
+                                   uint32_t fh, uint32_t pitch, uint32_t transparent, uint32_t key, uint32_t threshold,
+                                   uint32_t key_border, ADDR mask)
+{
+    img_t img;
+    BLENDER(b);
+    uint32_t rs = img_read(&img, cs, P(frame), fw, fh, pitch, g_full_range);
+    if (rs) LEAVE(rs);
+    img_domain(&img, 0, g_full_range);
+    int kr = key >> 16 & 255, kg = key >> 8 & 255, kb = key & 255;
+    for (size_t i = 0; i < (size_t)fw * fh; i++) {
+        uint8_t *p = img.px + 4 * i;
+        if ((abs(p[0] - kr) <= (int)threshold && abs(p[1] - kg) <= (int)threshold && abs(p[2] - kb) <= (int)threshold)
+            || (mask && !P(mask)[i]))
+            p[3] = 0;
+    }
+    LEAVE(put_scaled(bl, num, x, y, w, h, transparent, &img));
+}
+
+API uint32_t AMESDK_OSD_SET_ALPHA_BLENDING(ADDR b, uint32_t cs, uint32_t fw, uint32_t fh, ADDR frame, uint32_t size)
+{
+    img_t img;
+    BLENDER(b);
+    if (!frame || size < frame_size(cs, fw, fh, 0)) LEAVE(RS_INVALID_PARAMETER);
+    uint32_t rs = img_read(&img, cs, P(frame), fw, fh, 0, g_full_range);
+    if (rs) LEAVE(rs);
+    for (int i = 0; i < bl->n; i++) img_blend(&img, &bl->obj[i].img, bl->obj[i].x, bl->obj[i].y, bl->obj[i].transparent, g_full_range);
+    rs = img_write(&img, cs, P(frame), 0, g_full_range);
+    img_free(&img);
+    LEAVE(rs);
+}
+
 /* ---- A14: memory helpers ---- */
 
 API uint64_t HELPER_OBJPTR(void *obj) { return (uint64_t)(uintptr_t)obj; }
