@@ -1,4 +1,3 @@
-Imports System.Threading
 Imports Xunit
 
 ''' <summary>Jobs A8 and A9: the stand-in codec and in-process streaming. Shared by 001 and 003.</summary>
@@ -89,10 +88,7 @@ Public Class CodecNetworkTests
         Assert.Equal(0UI, EXPORTS.AMESDK_NETWORK_SET_CUSTOM_PROPERTY(server, "mode", "fast"))
 
         Assert.Equal(0UI, EXPORTS.AMESDK_RUN(client))
-        Dim deadline = DateTime.Now.AddSeconds(5)
-        While Received.Count < 3 AndAlso DateTime.Now < deadline
-            Thread.Sleep(10)
-        End While
+        WaitUntil(Function() Received.Count >= 3)
         Assert.Equal(0UI, EXPORTS.AMESDK_DESTROY(client))
         Assert.Equal({(100.0, New Byte() {1, 2, 3}, 1UI, CType(7, Addr)), (200.0, New Byte() {4, 5}, 0UI, CType(7, Addr)), (300.0, New Byte() {6}, 1UI, CType(7, Addr))}, Received)
         Assert.Equal({"join 0 alice 7F000001 42", "set quality=high", "get bitrate", "leave 0 alice 7F000001 42"}, events)

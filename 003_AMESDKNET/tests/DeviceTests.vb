@@ -46,10 +46,7 @@ Public Class DeviceTests
         Assert.Equal({0.0, 1 / 30.0}, Frames.Select(Function(f) f.Time))
         Assert.All(Frames, Sub(f) Assert.Equal((640UI * 480UI * 2UI, 1UI, CType(55, Addr)), (f.Length, f.Key, f.User)))
         Assert.Equal(0UI, EXPORTS.AMESDK_RUN(handle))
-        Dim deadline = DateTime.Now.AddSeconds(5)
-        While Frames.Count < 6 AndAlso DateTime.Now < deadline
-            Thread.Sleep(10)
-        End While
+        WaitUntil(Function() Frames.Count >= 6)
         Assert.Equal(0UI, EXPORTS.AMESDK_PAUSE(handle))
         Dim paused = Frames.Count
         Thread.Sleep(100)

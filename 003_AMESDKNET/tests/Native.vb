@@ -13,6 +13,14 @@ Public Module Native
         Marshal.Copy(bytes, 0, New IntPtr(CLng(address)), bytes.Length)
     End Sub
 
+    ''' <summary>Waits, up to five seconds, for what a delivery thread does.</summary>
+    Public Sub WaitUntil(ByVal condition As Func(Of Boolean))
+        Dim deadline = DateTime.Now.AddSeconds(5)
+        While Not condition() AndAlso DateTime.Now < deadline
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
+
     Public Function AnsiAt(ByVal address As ULong) As String
         Return Marshal.PtrToStringAnsi(New IntPtr(CLng(address)))
     End Function

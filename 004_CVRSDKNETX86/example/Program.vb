@@ -1,13 +1,10 @@
 Imports System.IO
 Imports System.Runtime.InteropServices
-Imports CVRSDK.NET.X86
 Imports ColorSpace = QCAP.NET.X86.EXPORTS.ColorSpaceTypeEnum
-Imports Memory = AMESDK.NET.EXPORTS
 
 ''' <summary>
 ''' Renders a generated YUY2 frame into a channel, shows an overlay with a rectangle over it and writes
-''' a BMP and a JPG snapshot. The frame lies below 4 GB, from AMESDK.NET's HELPER_MALLOC, since this
-''' part carries addresses as UInt32.
+''' a BMP and a JPG snapshot. Shared by the 004 and 005 examples; Part.vb beside each holds what differs.
 ''' </summary>
 Module Program
 
@@ -22,17 +19,16 @@ Module Program
                 frame(at + 1) = CByte(240 - 112 * y \ Height) : frame(at + 3) = CByte(16 + 224 * y \ Height)
             Next
         Next
-        Dim address = Memory.HELPER_MALLOC(CUInt(frame.Length))
-        Marshal.Copy(frame, 0, New IntPtr(address), frame.Length)
+        Dim address = Part.Frame(frame)
 
         Dim renderer = EXPORTS.CVRSDK_CREATE()
         Dim channel = EXPORTS.CVRSDK_INSERT_CHANNEL_WINDOW(renderer, 0, 640, 360, 0, 1, &H202060)
-        Dim status = EXPORTS.CVRSDK_UPDATE_VIDEO_BUFFER(channel, ColorSpace.QCAP_COLORSPACE_TYEP_YUY2, address, Width, Height, 0, 0)
+        Dim status = Part.Update(channel, ColorSpace.QCAP_COLORSPACE_TYEP_YUY2, address, Width, Height)
         Console.WriteLine($"renderer {renderer}, channel {channel} of 640x360: YUY2 {Width}x{Height} frame, status {status}")
 
         ' A 200x100 ARGB32 overlay: a half-transparent yellow rectangle with an opaque red border.
         Dim overlay = EXPORTS.CVRSDK_CREATE_OVERLAY_BUFFER(channel, 200, 100)
-        Dim dc As UInt32
+        Dim dc As MemoryDC
         EXPORTS.CVRSDK_LOCK_OVERLAY_BUFFER(channel, overlay, dc)
         Dim pixels(200 * 100 * 4 - 1) As Byte
         For y = 0 To 99
@@ -47,11 +43,11 @@ Module Program
         EXPORTS.CVRSDK_SHOW_OVERLAY_BUFFER(channel, overlay, 1, 60, 40)
         Console.WriteLine($"overlay {overlay}: 200x100 rectangle shown at (60, 40)")
 
-        Dim bmp = Path.Combine(Path.GetTempPath(), "cvrsdk-x86-example.bmp"), jpg = Path.ChangeExtension(bmp, ".jpg")
+        Dim bmp = Path.Combine(Path.GetTempPath(), $"{GetType(EXPORTS).Assembly.GetName().Name}-example.bmp"), jpg = Path.ChangeExtension(bmp, ".jpg")
         Console.WriteLine($"BMP snapshot: {bmp} (status {EXPORTS.CVRSDK_SNAPSHOT_BMP(channel, bmp)})")
         Console.WriteLine($"JPG snapshot: {jpg} (status {EXPORTS.CVRSDK_SNAPSHOT_JPG(channel, jpg)})")
         EXPORTS.CVRSDK_DESTROY(renderer)
-        Memory.HELPER_FREE(address)
+        Part.Free(address)
     End Sub
 
 End Module

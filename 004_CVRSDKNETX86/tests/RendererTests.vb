@@ -1,20 +1,11 @@
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports Xunit
-Imports CVRSDK.NET.X86
-Imports Memory = AMESDK.NET.EXPORTS
-
-''' <summary>Jobs C1, C2 and C3 through 004's declarations; frames lie below 4 GB, from HELPER_MALLOC.</summary>
+''' <summary>Jobs C1, C2 and C3. Shared by 004 and 005; Part.vb beside each example holds what differs.</summary>
 Public Class RendererTests
 
     Private Const RGB24 As UInt32 = 0
-    Private ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "cvrsdk-x86-" & Guid.NewGuid().ToString("N"))).FullName
-
-    Private Shared Function Frame(ByVal ParamArray bytes As Byte()) As UInt32
-        Dim address = Memory.HELPER_MALLOC(CUInt(bytes.Length))
-        Marshal.Copy(bytes, 0, New IntPtr(address), bytes.Length)
-        Return address
-    End Function
+    Private ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "cvrsdk-" & Guid.NewGuid().ToString("N"))).FullName
 
     ''' <summary>The BMP's pixel at (x, y) from the top, as R, G, B.</summary>
     Private Shared Function Pixel(ByVal bmp As Byte(), ByVal x As Integer, ByVal y As Integer) As Byte()
@@ -24,17 +15,17 @@ Public Class RendererTests
     End Function
 
     ''' <summary>A renderer with an 8x4 channel (background &amp;H102030, aspect kept) showing a 2x2 frame.</summary>
-    Private Function Render(ByRef renderer As UInt32) As UInt32
+    Private Function Render(ByRef renderer As Handle) As Handle
         renderer = EXPORTS.CVRSDK_CREATE()
         Dim channel = EXPORTS.CVRSDK_INSERT_CHANNEL_WINDOW(renderer, 0, 8, 4, 0, 1, &H102030)
-        Assert.NotEqual(0UI, channel)
-        Assert.Equal(0UI, EXPORTS.CVRSDK_UPDATE_VIDEO_BUFFER(channel, RGB24, Frame(255, 0, 0, 0, 255, 0, 0, 0, 255, 255, 255, 255), 2, 2, 0, 0))
+        Assert.NotEqual(CType(0, Handle), channel)
+        Assert.Equal(0UI, Update(channel, RGB24, Frame(255, 0, 0, 0, 255, 0, 0, 0, 255, 255, 255, 255), 2, 2))
         Return channel
     End Function
 
     <Fact>
     Public Sub C1_RenderVideoIntoAChannel()
-        Dim renderer As UInt32
+        Dim renderer As Handle
         Dim channel = Render(renderer)
         Assert.Equal(0UI, EXPORTS.CVRSDK_RESIZE_CHANNEL_WINDOW(channel))
         Assert.Equal(0UI, EXPORTS.CVRSDK_SNAPSHOT_BMP(channel, Path.Combine(Folder, "c1.bmp")))
@@ -51,10 +42,10 @@ Public Class RendererTests
 
     <Fact>
     Public Sub C2_OverlayIsLockedWrittenUnlockedAndShown()
-        Dim renderer As UInt32
+        Dim renderer As Handle
         Dim channel = Render(renderer)
         Dim overlay = EXPORTS.CVRSDK_CREATE_OVERLAY_BUFFER(channel, 2, 1)
-        Dim dc As UInt32
+        Dim dc As MemoryDC
         Assert.Equal(0UI, EXPORTS.CVRSDK_LOCK_OVERLAY_BUFFER(channel, overlay, dc))
         Dim surface(7) As Byte
         Marshal.Copy(New IntPtr(dc), surface, 0, 8)
@@ -69,10 +60,10 @@ Public Class RendererTests
 
     <Fact>
     Public Sub C3_SnapshotsShowTheShownOverlaysByTheirAlpha()
-        Dim renderer As UInt32
+        Dim renderer As Handle
         Dim channel = Render(renderer)
         Dim shown = EXPORTS.CVRSDK_CREATE_OVERLAY_BUFFER(channel, 2, 1), hidden = EXPORTS.CVRSDK_CREATE_OVERLAY_BUFFER(channel, 1, 1)
-        Dim dc As UInt32
+        Dim dc As MemoryDC
         EXPORTS.CVRSDK_LOCK_OVERLAY_BUFFER(channel, shown, dc)
         Marshal.Copy(New Byte() {255, 0, 0, 255, 128, 255, 255, 255}, 0, New IntPtr(dc), 8)
         EXPORTS.CVRSDK_UNLOCK_OVERLAY_BUFFER(channel, shown, dc)
@@ -93,17 +84,17 @@ Public Class RendererTests
 
     <Fact>
     Public Sub UnknownRenderersRemovedChannelsAndForeignDCsAreRefused()
-        Assert.Equal(0UI, EXPORTS.CVRSDK_INSERT_CHANNEL_WINDOW(98765, 0, 8, 4))
-        Dim renderer As UInt32
+        Assert.Equal(CType(0, Handle), EXPORTS.CVRSDK_INSERT_CHANNEL_WINDOW(98765, 0, 8, 4))
+        Dim renderer As Handle
         Dim channel = Render(renderer)
         Dim overlay = EXPORTS.CVRSDK_CREATE_OVERLAY_BUFFER(channel, 2, 2)
-        Dim dc As UInt32
+        Dim dc As MemoryDC
         EXPORTS.CVRSDK_LOCK_OVERLAY_BUFFER(channel, overlay, dc)
-        Assert.Equal(5UI, EXPORTS.CVRSDK_UNLOCK_OVERLAY_BUFFER(channel, overlay, dc + 4UI))
+        Assert.Equal(5UI, EXPORTS.CVRSDK_UNLOCK_OVERLAY_BUFFER(channel, overlay, dc + 4))
         Assert.Equal(0UI, EXPORTS.CVRSDK_REMOVE_CHANNEL_WINDOW(renderer, channel))
-        Assert.Equal({4UI, 4UI, 4UI, 4UI}, {EXPORTS.CVRSDK_UPDATE_VIDEO_BUFFER(channel, RGB24, Frame(1, 2, 3), 1, 1, 0, 0), EXPORTS.CVRSDK_RESIZE_CHANNEL_WINDOW(channel),
+        Assert.Equal({4UI, 4UI, 4UI, 4UI}, {Update(channel, RGB24, Frame(1, 2, 3), 1, 1), EXPORTS.CVRSDK_RESIZE_CHANNEL_WINDOW(channel),
                                           EXPORTS.CVRSDK_REMOVE_CHANNEL_WINDOW(renderer, channel), EXPORTS.CVRSDK_SNAPSHOT_BMP(channel, Path.Combine(Folder, "gone.bmp"))})
-        Assert.Equal(0UI, EXPORTS.CVRSDK_CREATE_OVERLAY_BUFFER(channel, 2, 2))
+        Assert.Equal(CType(0, Handle), EXPORTS.CVRSDK_CREATE_OVERLAY_BUFFER(channel, 2, 2))
         EXPORTS.CVRSDK_DESTROY(renderer)
     End Sub
 
