@@ -296,7 +296,7 @@ static void pattern(img_t *img, uint64_t frame_no)
 static int make_frame(device_t *d, int s)
 {
     slot_t *sl = &d->slot[s];
-    size_t len = frame_size(d->v_cs, d->v_w, d->v_h, 0);
+    size_t len = frame_size(d->v_cs, d->v_w, d->v_h);
     img_t img, zoomed;
     if (!len || !img_new(&img, d->v_w, d->v_h, 0)) return RS_NON_SUPPORT;
     pattern(&img, d->frame_no);
@@ -458,7 +458,7 @@ API uint32_t AMESDK_SET_VIDEO_FORMAT(uint32_t h, uint32_t cs, uint32_t w, uint32
 {
     ENTER(h);
     if (cs == CS_H264) LEAVE(RS_NON_SUPPORT);
-    if (!frame_size(cs, w, hh, 0) || fps <= 0) LEAVE(RS_INVALID_PARAMETER);
+    if (!frame_size(cs, w, hh) || fps <= 0) LEAVE(RS_INVALID_PARAMETER);
     d->v_cs = cs; d->v_w = w; d->v_h = hh; d->v_bits = bits; d->v_fps = fps;
     LEAVE(RS_OK);
 }
@@ -673,7 +673,7 @@ static uint32_t snapshot(const uint8_t *frame, uint32_t cs, uint32_t w, uint32_t
     img_t img, scaled;
     uint8_t *data;
     size_t len;
-    uint32_t rs = img_read(&img, cs, frame, w, h, 0, g_full_range);
+    uint32_t rs = img_read(&img, cs, frame, w, h, 0);
     if (rs) return rs;
     if (!cw || !ch) { cx = cy = 0; cw = w; ch = h; }
     rs = img_scale(&img, cx, cy, cw, ch, &scaled, dw ? dw : cw, dh ? dh : ch);
@@ -748,7 +748,7 @@ static uint32_t convert(uint32_t from, uint32_t to, uint32_t cxo, uint32_t cyo, 
 {
     img_t img, scaled;
     if (!out) return RS_INVALID_PARAMETER;
-    uint32_t rs = img_read(&img, from, P(in), cxo, cyo, cwo, g_full_range);
+    uint32_t rs = img_read(&img, from, P(in), cxo, cyo, cwo);
     if (rs) return rs;
     if ((cxe && cxe != cxo) || (cye && cye != cyo)) {
         rs = img_scale(&img, 0, 0, img.w, img.h, &scaled, cxe ? cxe : cxo, cye ? cye : cyo);
@@ -801,12 +801,12 @@ API uint32_t ROTATE_BOUNDARY_MMX(uint32_t cxo, uint32_t cyo, uint32_t *cxe, uint
 API uint32_t ROTATE_MMX(uint32_t cs, SIZES, double angle, uint32_t method, ADDR out_temp, ADDR in_temp, uint32_t clear)
 {
     img_t src, dst;
-    uint32_t rs = img_read(&src, cs, P(in), cxo, cyo, cwo, g_full_range);
+    uint32_t rs = img_read(&src, cs, P(in), cxo, cyo, cwo);
     if (rs) return rs;
     if (!out || !cxe || !cye) rs = RS_INVALID_PARAMETER;
     else if (clear) {
         if (img_new(&dst, cxe, cye, src.yuv)) img_fill(&dst, 0x000000, g_full_range); else rs = RS_INVALID_PARAMETER;
-    } else rs = img_read(&dst, cs, P(out), cxe, cye, cwe, g_full_range);
+    } else rs = img_read(&dst, cs, P(out), cxe, cye, cwe);
     if (rs) { img_free(&src); return rs; }
     img_domain(&dst, src.yuv, g_full_range);
     double a = angle * M_PI / 180, c = cos(a), s = sin(a);
@@ -865,7 +865,7 @@ static void deinterlace_plane(uint8_t *p, size_t row_bytes, uint32_t rows, int b
 API uint32_t AMESDK_DI_DEINTERLACE(uint32_t h, ADDR frame, uint32_t size)
 {
     ENTER(h);
-    size_t need = frame_size(d->v_cs, d->v_w, d->v_h, 0);
+    size_t need = frame_size(d->v_cs, d->v_w, d->v_h);
     if (!frame || size < need) LEAVE(RS_INVALID_PARAMETER);
     int blend = pget(d, K_DI_METHOD, 0, 0) == 0;
     if (d->v_cs == CS_YV12 || d->v_cs == CS_I420) {
@@ -891,13 +891,13 @@ static uint32_t encode(device_t *d, ADDR src, uint32_t cs, uint32_t w, uint32_t 
 {
     img_t img, crop;
     if (!src || !out || !size) return RS_INVALID_PARAMETER;
-    uint32_t rs = img_read(&img, cs, P(src), w, h, pitch, g_full_range);
+    uint32_t rs = img_read(&img, cs, P(src), w, h, pitch);
     if (rs) return rs;
     if (!cw || !ch) { cx = cy = 0; cw = w; ch = h; }
     rs = img_scale(&img, cx, cy, cw, ch, &crop, cw, ch);
     img_free(&img);
     if (rs) return rs;
-    size_t len = frame_size(cs, cw, ch, 0);
+    size_t len = frame_size(cs, cw, ch);
     uint8_t *stream = low_alloc(sizeof(codec_header_t) + len);
     if (!stream) { img_free(&crop); return RS_GENERAL; }
     codec_header_t hd = { CODEC_MARKER, cs, cw, ch, ts, 0, 0 };
@@ -935,7 +935,7 @@ API uint32_t AMESDK_CODEC_ENCODE_BUFFER(uint32_t h, ADDR src, uint32_t len, ADDR
                                         uint64_t *out_ts)
 {
     ENTER(h);
-    if (len < frame_size(d->v_cs, d->v_w, d->v_h, 0)) LEAVE(RS_INVALID_PARAMETER);
+    if (len < frame_size(d->v_cs, d->v_w, d->v_h)) LEAVE(RS_INVALID_PARAMETER);
     if (out_ts) *out_ts = ts;
     LEAVE(encode(d, src, d->v_cs, d->v_w, d->v_h, 0, 0, 0, 0, 0, 0, ts, out, size, NULL));
 }
@@ -945,7 +945,7 @@ static const codec_header_t *parse(ADDR stream, uint32_t len)
 {
     const codec_header_t *hd = (const codec_header_t *)P(stream);
     if (!stream || len < sizeof *hd || hd->marker != CODEC_MARKER) return NULL;
-    return len - sizeof *hd == frame_size(hd->cs, hd->w, hd->h, 0) ? hd : NULL;
+    return len - sizeof *hd == frame_size(hd->cs, hd->w, hd->h) ? hd : NULL;
 }
 
 API uint32_t AMESDK_CODEC_DECODE(uint32_t h, ADDR stream, uint32_t len, uint32_t key)
@@ -2316,7 +2316,7 @@ API uint32_t AMESDK_OSD_SET_BUFFER(ADDR b, uint32_t num, int x, int y, int w, in
 {
     img_t img;
     BLENDER(b);
-    uint32_t rs = img_read(&img, cs, P(frame), fw, fh, pitch, g_full_range);
+    uint32_t rs = img_read(&img, cs, P(frame), fw, fh, pitch);
     if (rs) LEAVE(rs);
     img_domain(&img, 0, g_full_range);
     int kr = key >> 16 & 255, kg = key >> 8 & 255, kb = key & 255;
@@ -2333,8 +2333,8 @@ API uint32_t AMESDK_OSD_SET_ALPHA_BLENDING(ADDR b, uint32_t cs, uint32_t fw, uin
 {
     img_t img;
     BLENDER(b);
-    if (!frame || size < frame_size(cs, fw, fh, 0)) LEAVE(RS_INVALID_PARAMETER);
-    uint32_t rs = img_read(&img, cs, P(frame), fw, fh, 0, g_full_range);
+    if (!frame || size < frame_size(cs, fw, fh)) LEAVE(RS_INVALID_PARAMETER);
+    uint32_t rs = img_read(&img, cs, P(frame), fw, fh, 0);
     if (rs) LEAVE(rs);
     for (int i = 0; i < bl->n; i++) img_blend(&img, &bl->obj[i].img, bl->obj[i].x, bl->obj[i].y, bl->obj[i].transparent, g_full_range);
     rs = img_write(&img, cs, P(frame), 0, g_full_range);

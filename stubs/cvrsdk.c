@@ -147,7 +147,7 @@ static uint32_t update(H c, uint32_t cs, H buffer, uint32_t w, uint32_t h, uint3
     pthread_mutex_lock(&g_lock);
     channel_t *ch = channel_get(c);
     if (!ch) LEAVE((uint32_t)RS_INVALID_DEVICE);
-    uint32_t rs = img_read(&src, cs, (const uint8_t *)(uintptr_t)buffer, w, h, pitch, 0);
+    uint32_t rs = img_read(&src, cs, (const uint8_t *)(uintptr_t)buffer, w, h, pitch);
     if (rs) LEAVE(rs);
     int dw = ch->frame.w, dh = ch->frame.h;
     if (ch->aspect) {
@@ -247,7 +247,7 @@ static uint32_t snapshot(H c, const char *path, int jpg)
     if (!path || !*path || !img_new(&shot, ch->frame.w, ch->frame.h, 0)) LEAVE((uint32_t)RS_INVALID_PARAMETER);
     memcpy(shot.px, ch->frame.px, (size_t)shot.w * shot.h * 4);
     for (overlay_t *ov = ch->overlays; ov; ov = ov->next)
-        if (ov->shown && img_read(&layer, CS_ARGB32, ov->surface, ov->w, ov->h, 0, 0) == RS_OK) {
+        if (ov->shown && img_read(&layer, CS_ARGB32, ov->surface, ov->w, ov->h, 0) == RS_OK) {
             img_blend(&shot, &layer, ov->x, ov->y, 0, 0);
             img_free(&layer);
         }

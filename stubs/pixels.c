@@ -32,7 +32,7 @@ void low_free(void *p)
     if (p) munmap((uint8_t *)p - 16, *(size_t *)((uint8_t *)p - 16));
 }
 
-int cs_is_yuv(uint32_t cs)
+static int cs_is_yuv(uint32_t cs)
 {
     return cs == CS_YUY2 || cs == CS_UYVY || cs == CS_YV12 || cs == CS_I420;
 }
@@ -48,16 +48,12 @@ static int bytes_per_pixel(uint32_t cs)
     }
 }
 
-size_t frame_size(uint32_t cs, int w, int h, int pitch)
+size_t frame_size(uint32_t cs, int w, int h)
 {
     int bpp = bytes_per_pixel(cs);
     if (!bpp || w <= 0 || h <= 0) return 0;
-    if (!pitch) pitch = w * bpp;
-    if (cs == CS_YV12 || cs == CS_I420) {
-        int cpitch = pitch == w ? (w + 1) / 2 : pitch / 2;
-        return (size_t)pitch * h + 2 * (size_t)cpitch * ((h + 1) / 2);
-    }
-    return (size_t)pitch * h;
+    if (cs == CS_YV12 || cs == CS_I420) return (size_t)w * h + 2 * (size_t)((w + 1) / 2) * ((h + 1) / 2);
+    return (size_t)w * bpp * h;
 }
 
 int img_new(img_t *img, int w, int h, int yuv)
@@ -145,9 +141,8 @@ static void planes(uint32_t cs, uint8_t *base, int w, int h, int pitch, uint8_t 
     *v = cs == CS_I420 ? second : first;
 }
 
-int img_read(img_t *img, uint32_t cs, const uint8_t *src, int w, int h, int pitch, int full)
+int img_read(img_t *img, uint32_t cs, const uint8_t *src, int w, int h, int pitch)
 {
-    (void)full;
     int bpp = bytes_per_pixel(cs);
     if (!bpp) return cs == CS_H264 ? RS_NON_SUPPORT : RS_INVALID_PARAMETER;
     if (!src || w <= 0 || h <= 0) return RS_INVALID_PARAMETER;

@@ -20,12 +20,11 @@ typedef struct { int w, h, yuv; uint8_t *px; } img_t;
 
 void *low_alloc(size_t n);          /* zeroed memory below 4 GB */
 void low_free(void *p);
-int cs_is_yuv(uint32_t cs);
-size_t frame_size(uint32_t cs, int w, int h, int pitch);   /* 0 for an unknown colour space or H264 */
+size_t frame_size(uint32_t cs, int w, int h);   /* packed; 0 for an unknown colour space or H264 */
 int img_new(img_t *img, int w, int h, int yuv);
 void img_free(img_t *img);
 void img_fill(img_t *img, uint32_t rrggbb, int full);
-int img_read(img_t *img, uint32_t cs, const uint8_t *src, int w, int h, int pitch, int full);
+int img_read(img_t *img, uint32_t cs, const uint8_t *src, int w, int h, int pitch);
 int img_write(img_t *img, uint32_t cs, uint8_t *dst, int pitch, int full);
 void img_domain(img_t *img, int yuv, int full);
 int img_scale(const img_t *src, int sx, int sy, int sw, int sh, img_t *dst, int dw, int dh);
