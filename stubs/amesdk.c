@@ -1052,8 +1052,10 @@ static void net_free(device_t *d, struct leave *leave)
         uint16_t port;
         parse_url(d->name, leave->user, sizeof leave->user, &port);
     }
-    for (int s = 0; s < MAX_STREAMS; s++)
-        for (int i = 0; i < QUEUE; i++) { low_free(n->video[s].buf[i].data); low_free(n->audio[s].buf[i].data); }
+    for (int s = 0; s < MAX_STREAMS; s++) {
+        for (int i = 0; i < n->video[s].count; i++) low_free(n->video[s].buf[i].data);
+        for (int i = 0; i < n->audio[s].count; i++) low_free(n->audio[s].buf[i].data);
+    }
     for (int i = 0; i < QUEUE; i++) low_free(n->copies[i]);
     low_free(n->property);
     low_free(n->value);
