@@ -1730,8 +1730,9 @@ static uint32_t get_map(uint32_t h, uint32_t kind, int part, size_t size, ADDR *
     static const uint8_t zeros[sizeof(gps_t)];
     uint8_t *out = low_alloc(total * (part < 0 ? sizeof(uint64_t) : size) + 1);
     if (!out) LEAVE(RS_GENERAL);
-    for (uint32_t i = 0; i < total; i++) {
-        record_t *r = nth(&f->m, kind, 0, i);
+    for (int i = 0; i < f->m.n; i++) {
+        record_t *r = &f->m.r[i];
+        if (r->h.kind != kind || r->h.track != 0) continue;
         if (part < 0) memcpy(out + sizeof(uint64_t) * k++, &r->h.ts, sizeof(uint64_t));
         else if (memcmp(r->bytes + part, zeros, size)) memcpy(out + size * k++, r->bytes + part, size);
     }
@@ -1793,9 +1794,13 @@ API uint32_t AMESDK_FILE_SET_MEDIA_POSITION(uint32_t h, int64_t position, uint32
     READER();
     uint64_t first, last;
     span(&f->m, R_VIDEO, &first, &last);
-    record_t *r;
-    for (uint32_t i = 0; (r = nth(&f->m, R_VIDEO, 0, i)) != NULL; i++)
-        if ((int64_t)(r->h.ts - first) >= position) { f->cur = i; LEAVE(RS_OK); }
+    uint32_t sample = 0;
+    for (int i = 0; i < f->m.n; i++) {
+        record_t *r = &f->m.r[i];
+        if (r->h.kind != R_VIDEO || r->h.track != 0) continue;
+        if ((int64_t)(r->h.ts - first) >= position) { f->cur = sample; LEAVE(RS_OK); }
+        sample++;
+    }
     LEAVE(RS_INVALID_PARAMETER);
 }
 
@@ -1987,7 +1992,8 @@ API uint32_t AMESDK_FILE_GET_FILE_INFO_LIST_ELEMENT(ADDR list, uint32_t index, f
     if (v) { info->cs = v->cs; info->w = v->w; info->h = v->h; info->bits = v->bits; info->fps = v->fps; info->flags = v->flags; }
     if (a) { info->channels = a->ch; info->audio_bits = a->bits; info->rate = a->rate; }
     uint32_t moving = 0;
-    for (uint32_t i = 0; i < info->video_frames; i++) moving += ((vextra_t *)nth(&m, R_VIDEO, 0, i)->bytes)->motion.strength > 0;
+    for (int i = 0; i < m.n; i++)
+        moving += m.r[i].h.kind == R_VIDEO && m.r[i].h.track == 0 && ((vextra_t *)m.r[i].bytes)->motion.strength > 0;
     if (info->video_frames) info->motion_ratio = 100 * moving / info->video_frames;
     record_t *first_audio = nth(&m, R_AUDIO, 0, 0);
     if (a && first_audio && a->ch * a->bits >= 8)
