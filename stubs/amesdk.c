@@ -2227,18 +2227,11 @@ API uint32_t AMESDK_OSD_MOVE_OBJ(ADDR b, uint32_t num, uint32_t x, uint32_t y)
     LEAVE(RS_INVALID_PARAMETER);
 }
 
-/* Characters of UTF-8 (Mono's ANSI) or UTF-16 text. */
+/* Characters of UTF-8 text (Mono's ANSI). */
 static uint32_t chars8(const char *s)
 {
     uint32_t n = 0;
     for (; s && *s; s++) n += ((uint8_t)*s & 0xC0) != 0x80;
-    return n;
-}
-
-static uint32_t chars16(const uint16_t *s)
-{
-    uint32_t n = 0;
-    for (; s && *s; s++) n += (*s & 0xFC00) != 0xDC00;
     return n;
 }
 
@@ -2263,20 +2256,21 @@ API uint32_t AMESDK_OSD_GET_TEXT_BOUNDARY(ADDR b, uint32_t num, const char *text
     return text_boundary(b, chars8(text), size, w, h);
 }
 
-API uint32_t AMESDK_OSD_GET_TEXT_BOUNDARY_W(ADDR b, uint32_t num, const uint16_t *text, const uint16_t *font, uint32_t style,
+/* The _W forms' text is a VBByRefStr string, which Mono marshals as UTF-8 whatever the CharSet. */
+API uint32_t AMESDK_OSD_GET_TEXT_BOUNDARY_W(ADDR b, uint32_t num, const char *text, const char *font, uint32_t style,
                                            uint32_t size, uint32_t *w, uint32_t *h)
 {
-    return text_boundary(b, chars16(text), size, w, h);
+    return text_boundary(b, chars8(text), size, w, h);
 }
 
 /* A text object: its rectangle (the text's boundary when zero) in the background colour, with a border. */
-static uint32_t set_text(ADDR b, uint32_t num, int x, int y, int w, int h, const void *text, int wide, uint32_t size,
+static uint32_t set_text(ADDR b, uint32_t num, int x, int y, int w, int h, const char *text, uint32_t size,
                          uint32_t background, uint32_t border, uint32_t border_width, uint32_t transparent)
 {
     img_t img;
     BLENDER(b);
     uint32_t bw = 0, bh = 0;
-    if (w <= 0 || h <= 0) boundary(wide ? chars16(text) : chars8(text), size, &bw, &bh);
+    if (w <= 0 || h <= 0) boundary(chars8(text), size, &bw, &bh);
     if (!img_new(&img, w > 0 ? w : (int)bw, h > 0 ? h : (int)bh, 0)) LEAVE(RS_INVALID_PARAMETER);
     img_fill(&img, background, 0);
     uint8_t edge[4] = { border >> 16, border >> 8, border, 255 };
@@ -2291,14 +2285,14 @@ API uint32_t AMESDK_OSD_SET_TEXT(ADDR b, uint32_t num, int x, int y, int w, int 
                                  uint32_t style, uint32_t size, uint32_t color, uint32_t background, uint32_t border,
                                  uint32_t border_width, uint32_t transparent, uint32_t text_x, uint32_t text_y, uint32_t align)
 {
-    return set_text(b, num, x, y, w, h, text, 0, size, background, border, border_width, transparent);
+    return set_text(b, num, x, y, w, h, text, size, background, border, border_width, transparent);
 }
 
-API uint32_t AMESDK_OSD_SET_TEXT_W(ADDR b, uint32_t num, int x, int y, int w, int h, const uint16_t *text, const uint16_t *font,
+API uint32_t AMESDK_OSD_SET_TEXT_W(ADDR b, uint32_t num, int x, int y, int w, int h, const char *text, const char *font,
                                    uint32_t style, uint32_t size, uint32_t color, uint32_t background, uint32_t border,
                                    uint32_t border_width, uint32_t transparent, uint32_t text_x, uint32_t text_y, uint32_t align)
 {
-    return set_text(b, num, x, y, w, h, text, 1, size, background, border, border_width, transparent);
+    return set_text(b, num, x, y, w, h, text, size, background, border, border_width, transparent);
 }
 
 /* Scales a picture into the object's rectangle (its own size when zero) and puts it. */

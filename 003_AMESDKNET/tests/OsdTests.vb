@@ -29,6 +29,8 @@ Public Class OsdTests
         Dim width, height As UInteger
         Assert.Equal(0UI, EXPORTS.AMESDK_OSD_GET_TEXT_BOUNDARY(osd, 0, "Hello", "Sans", 0, 20, width, height))
         Assert.Equal((60UI, 24UI), (width, height))
+        Assert.Equal(0UI, EXPORTS.AMESDK_OSD_GET_TEXT_BOUNDARY_W(osd, 0, "Hello", "Sans", 0, 20, width, height))
+        Assert.Equal((60UI, 24UI), (width, height))
 
         ' Text 0: a 4x3 red box with a white border at (1, 1); text 1 (_W) a blue 1x1 box over it at (2, 2).
         Assert.Equal(0UI, EXPORTS.AMESDK_OSD_SET_TEXT(osd, 0, 1, 1, 4, 3, "Hi", "Sans", 0, 10, &HFFFFFFUI, &HFF0000UI, &HFFFFFFUI, 1, 0, 0, 0, 0))
