@@ -68,6 +68,7 @@ typedef struct dev {
     prop_t *props;
     int nprops;
     int running, stop_request;
+    int users;              /* its handle, a RUN thread and each STEP under way */
     pthread_t thread;
     uint64_t frame_no;
     uint64_t encoded;       /* frames encoded, for the GOP */
@@ -244,7 +245,7 @@ static uint32_t create(const char *name, uint32_t num, uint32_t type, const slot
     device_t *d = i < MAX_DEV ? calloc(1, sizeof(device_t)) : NULL;
     if (!d) LEAVE(0);
     g_dev[i] = d;
-    d->handle = g_next_handle++;
+    d->handle = g_next_handle++; d->users = 1;
     snprintf(d->name, sizeof d->name, "%s", name);
     d->num = num; d->type = type;
     memcpy(d->slot, slots, sizeof d->slot);
@@ -323,8 +324,8 @@ static int make_frame(device_t *d, int s)
 }
 
 /* Makes a frame (or takes the source's samples) for every slot with a callback and calls the
- * callbacks, outside the lock. */
-static void deliver(device_t *d)
+ * callbacks, outside the lock, until one destroys the handle; returns whether the handle is left. */
+static int deliver(device_t *d)
 {
     static __thread struct { buffer_cb cb; ADDR user; sample_t s; } calls[5 * 64];
     sample_t samples[64];
@@ -342,8 +343,11 @@ static void deliver(device_t *d)
     }
     d->frame_no++;
     UNLOCK();
-    for (int i = 0; i < n; i++) calls[i].cb(calls[i].s.t, calls[i].s.data, calls[i].s.len, calls[i].s.key, calls[i].user);
+    for (int i = 0; i < n && d->handle; i++) calls[i].cb(calls[i].s.t, calls[i].s.data, calls[i].s.len, calls[i].s.key, calls[i].user);
+    return d->handle != 0;
 }
+
+static void dev_release(device_t *d);
 
 static void *run_thread(void *arg)
 {
@@ -366,6 +370,8 @@ static void *run_thread(void *arg)
         }
         deliver(d);
     }
+    LOCK();
+    dev_release(d);
     return NULL;
 }
 
@@ -387,7 +393,7 @@ API uint32_t AMESDK_RUN(uint32_t h)
     if (d->running) LEAVE(RS_OK);
     d->stop_request = 0;
     if (pthread_create(&d->thread, NULL, run_thread, d)) LEAVE(RS_GENERAL);
-    d->running = 1;
+    d->running = 1; d->users++;
     LEAVE(RS_OK);
 }
 
@@ -409,31 +415,43 @@ API uint32_t AMESDK_STOP(uint32_t h)
 API uint32_t AMESDK_STEP(uint32_t h, uint32_t steps)
 {
     ENTER(h);
+    d->users++;
     UNLOCK();
-    for (uint32_t i = 0; i < steps; i++) deliver(d);
+    for (uint32_t i = 0; i < steps && deliver(d); i++) {}
+    LOCK();
+    dev_release(d);
     return RS_OK;
 }
 
 static void net_free(device_t *d, struct leave *leave);
 static void file_close(device_t *d);
 
-API uint32_t AMESDK_DESTROY(uint32_t h)
+/* Drops a use of a device and frees it after the last; the lock is held on entry and released on return. */
+static void dev_release(device_t *d)
 {
     struct leave leave = { 0 };
+    if (!--d->users) {
+        net_free(d, &leave);
+        file_close(d);
+        low_free(d->stream);
+        low_free(d->decoded);
+        for (int s = 0; s < 5; s++) low_free(d->slot[s].frame);
+        for (int i = 0; i < d->nprops; i++) low_free(d->props[i].bytes);
+        free(d->props);
+        free(d);
+    }
+    UNLOCK();
+    if (leave.cb) leave.cb(0, leave.user, 0x7F000001, leave.data);
+}
+
+API uint32_t AMESDK_DESTROY(uint32_t h)
+{
     ENTER(h);
     halt(d);
     for (int i = 0; i < MAX_DEV; i++)
         if (g_dev[i] == d) g_dev[i] = NULL;
-    net_free(d, &leave);
-    file_close(d);
-    low_free(d->stream);
-    low_free(d->decoded);
-    for (int s = 0; s < 5; s++) low_free(d->slot[s].frame);
-    for (int i = 0; i < d->nprops; i++) low_free(d->props[i].bytes);
-    free(d->props);
-    free(d);
-    UNLOCK();
-    if (leave.cb) leave.cb(0, leave.user, 0x7F000001, leave.data);
+    d->handle = 0;          /* delivery stops when the callback under way returns */
+    dev_release(d);
     return RS_OK;
 }
 
@@ -673,6 +691,7 @@ static uint32_t snapshot(const uint8_t *frame, uint32_t cs, uint32_t w, uint32_t
     img_t img, scaled;
     uint8_t *data;
     size_t len;
+    if (!(path && *path) && !(stream && stream_size)) return RS_INVALID_PARAMETER;
     uint32_t rs = img_read(&img, cs, frame, w, h, 0);
     if (rs) return rs;
     if (!cw || !ch) { cx = cy = 0; cw = w; ch = h; }

@@ -173,6 +173,16 @@ Public Class DeviceTests
         Assert.Equal(0UI, EXPORTS.AMESDK_DESTROY(handle))
         Assert.Equal({4UI, 4UI, 4UI, 4UI}, {EXPORTS.AMESDK_RUN(handle), EXPORTS.AMESDK_GET_STANDARD(handle, value),
                                           EXPORTS.AMESDK_DESTROY(handle), EXPORTS.AMESDK_SET_VOLUME(12345, 1)})
+        ' A callback that destroys its own device gets no further frame.
+        Dim delivered = 0
+        Dim destroyOwn As EXPORTS.PF_BUFFER_CALLBACK =
+            Function(dSampleTime, pBuffer, nBufferLen, bIsKeyFrame, pUserData)
+                delivered += 1
+                Return EXPORTS.AMESDK_DESTROY(handle)
+            End Function
+        handle = EXPORTS.AMESDK_CREATE("Cam One", 0UI, 0UI, 0UI, destroyOwn, 0UI)
+        Assert.Equal(0UI, EXPORTS.AMESDK_STEP(handle, 3))
+        Assert.Equal((1, 4UI), (delivered, EXPORTS.AMESDK_RUN(handle)))
     End Sub
 
     <Fact>

@@ -113,10 +113,12 @@ Public Class FrameTests
     End Sub
 
     <Fact>
-    Public Sub AStreamBufferTooSmallGetsTheSizeNeeded()
+    Public Sub ASnapshotWithNowhereToGoIsRefusedAndAStreamBufferTooSmallGetsTheSizeNeeded()
         Dim handle = EXPORTS.AMESDK_CREATE("Cam One", 0UI, 0UI, 0UI, Nothing, 0UI)
         Dim frame = Frames.Frame(1, 2, 3, 4, 5, 6)
         Dim stream = EXPORTS.HELPER_MALLOC(16), size As UInteger = 16
+        Assert.Equal(5UI, EXPORTS.AMESDK_OTHER_SNAPSHOT_BMP_EX(handle, "", frame, BGR24, 2UI, 1UI, 24UI, 0UI))
+        Assert.Equal(5UI, EXPORTS.AMESDK_OTHER_SNAPSHOT_JPG_EX(handle, "", frame, BGR24, 2UI, 1UI, 24UI, 0UI, 0UI, 0UI, 0UI, 0UI, 0UI, 80UI, 0UI, 0UI, size))
         Assert.Equal(10UI, EXPORTS.AMESDK_OTHER_SNAPSHOT_BMP_EX(handle, "", frame, BGR24, 2UI, 1UI, 24UI, 0UI, 0UI, 0UI, 0UI, 0UI, 0UI, 0UI, stream, size))
         Assert.Equal(62UI, size)
         EXPORTS.AMESDK_DESTROY(handle)
