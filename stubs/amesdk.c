@@ -691,7 +691,8 @@ static uint32_t snapshot(const uint8_t *frame, uint32_t cs, uint32_t w, uint32_t
     img_t img, scaled;
     uint8_t *data;
     size_t len;
-    if (!(path && *path) && !(stream && stream_size)) return RS_INVALID_PARAMETER;
+    int to_file = path && *path, to_stream = stream && stream_size;
+    if (!to_file && !to_stream) return RS_INVALID_PARAMETER;
     uint32_t rs = img_read(&img, cs, frame, w, h, 0);
     if (rs) return rs;
     if (!cw || !ch) { cx = cy = 0; cw = w; ch = h; }
@@ -701,8 +702,8 @@ static uint32_t snapshot(const uint8_t *frame, uint32_t cs, uint32_t w, uint32_t
     rs = img_encode(&scaled, jpg, quality, g_full_range, &data, &len);
     img_free(&scaled);
     if (rs) return rs;
-    if (path && *path) rs = write_file(path, data, len);
-    if (!rs && stream && stream_size) {
+    if (to_file) rs = write_file(path, data, len);
+    if (!rs && to_stream) {
         if (*stream_size < len) rs = RS_NEED_MORE_DATA;
         else memcpy(P(stream), data, len);
         *stream_size = (uint32_t)len;
@@ -2261,25 +2262,25 @@ static void boundary(uint32_t chars, uint32_t size, uint32_t *w, uint32_t *h)
     *h = (uint32_t)lround(1.2 * size);
 }
 
-static uint32_t text_boundary(ADDR b, uint32_t chars, uint32_t size, uint32_t *w, uint32_t *h)
+static uint32_t text_boundary(ADDR b, const char *text, uint32_t size, uint32_t *w, uint32_t *h)
 {
     BLENDER(b);
     if (!w || !h) LEAVE(RS_INVALID_PARAMETER);
-    boundary(chars, size, w, h);
+    boundary(chars8(text), size, w, h);
     LEAVE(RS_OK);
 }
 
 API uint32_t AMESDK_OSD_GET_TEXT_BOUNDARY(ADDR b, uint32_t num, const char *text, const char *font, uint32_t style,
                                          uint32_t size, uint32_t *w, uint32_t *h)
 {
-    return text_boundary(b, chars8(text), size, w, h);
+    return text_boundary(b, text, size, w, h);
 }
 
 /* The _W forms' text is a VBByRefStr string, which Mono marshals as UTF-8 whatever the CharSet. */
 API uint32_t AMESDK_OSD_GET_TEXT_BOUNDARY_W(ADDR b, uint32_t num, const char *text, const char *font, uint32_t style,
                                            uint32_t size, uint32_t *w, uint32_t *h)
 {
-    return text_boundary(b, chars8(text), size, w, h);
+    return text_boundary(b, text, size, w, h);
 }
 
 /* A text object: its rectangle (the text's boundary when zero) in the background colour, with a border. */
