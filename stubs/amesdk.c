@@ -943,10 +943,14 @@ API uint32_t AMESDK_CODEC_ENCODE_EX(uint32_t h, ADDR src, uint32_t cs, uint32_t 
     LEAVE(encode(d, src, cs, w, hh, pitch, cx, cy, cw, ch, force, ts, out, size, key));
 }
 
+/* The stand-in codec keeps frames in order, so a stream's presentation and decode times are its frame's. */
 API uint32_t AMESDK_CODEC_ENCODE_FRAME(uint32_t h, ADDR src, uint32_t cs, uint32_t w, uint32_t hh, ADDR *out,
-                                       uint32_t *size, uint32_t *key, uint32_t force, uint64_t ts)
+                                       uint32_t *size, uint32_t *key, uint32_t force, uint64_t ts, uint64_t *out_pts,
+                                       uint64_t *out_dts)
 {
     ENTER(h);
+    if (out_pts) *out_pts = ts;
+    if (out_dts) *out_dts = ts;
     LEAVE(encode(d, src, cs, w, hh, 0, 0, 0, 0, 0, force, ts, out, size, key));
 }
 
@@ -2368,7 +2372,7 @@ API uint32_t AMESDK_OSD_SET_ALPHA_BLENDING(ADDR b, uint32_t cs, uint32_t fw, uin
 
 API uint64_t HELPER_OBJPTR(void *obj) { return (uint64_t)(uintptr_t)obj; }
 API ADDR HELPER_MALLOC(uint32_t size) { return A(low_alloc(size)); }
-API void *HELPER_FREE(ADDR p) { low_free(P(p)); return NULL; }
+API void HELPER_FREE(ADDR p) { low_free(P(p)); }
 API ADDR HELPER_MEMCPY(ADDR dst, ADDR src, uint32_t size)
 {
     if (dst && src) memcpy(P(dst), P(src), size);

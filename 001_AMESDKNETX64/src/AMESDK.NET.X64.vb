@@ -330,7 +330,7 @@ End Function
 '''Summary of AMESDK_SOUNDCARD_ENUMERATION.
 ''' </summary>
 <DllImport("AMESDK.X64.DLL", EntryPoint:="AMESDK_SOUNDCARD_ENUMERATION", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=true)> _
-Public Shared Function AMESDK_SOUNDCARD_ENUMERATION(ByRef ppszSoundCardDevName As Char(), Optional ByVal bNext As UInteger = 0) As UInteger
+Public Shared Function AMESDK_SOUNDCARD_ENUMERATION(ByRef ppszSoundCardDevName As ULong, Optional ByVal bNext As UInteger = 0) As UInteger
 End Function
 ''' <summary>
 '''Summary of AMESDK_SOUNDCARD_ENUMERATION.
@@ -912,7 +912,7 @@ End Function
 '''Summary of AMESDK_CODEC_ENCODE.
 ''' </summary>
 <DllImport("AMESDK.X64.DLL", EntryPoint:="?AMESDK_CODEC_ENCODE@@YAHKPEAEKKKPEAPEAEPEAKPEAHH_KPEA_K5@Z", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=true)> _
-Public Shared Function AMESDK_CODEC_ENCODE(ByVal hDevHandle As UInteger, ByVal pSrcFrameBuffer As ULong, ByVal nSrcFrameColorSpaceType As UInteger, ByVal nSrcFrameWidth As UInteger, ByVal nSrcFrameHeight As UInteger, ByRef ppDstStreamBuffer As ULong, ByRef pDstStreamBufferSize As UInteger, ByRef pIsKeyFrame As UInteger, Optional ByVal bForceKeyFrame As UInteger = 0, Optional ByVal nSrcTimeStamp As ULong = 0) As UInteger
+Public Shared Function AMESDK_CODEC_ENCODE(ByVal hDevHandle As UInteger, ByVal pSrcFrameBuffer As ULong, ByVal nSrcFrameColorSpaceType As UInteger, ByVal nSrcFrameWidth As UInteger, ByVal nSrcFrameHeight As UInteger, ByRef ppDstStreamBuffer As ULong, ByRef pDstStreamBufferSize As UInteger, ByRef pIsKeyFrame As UInteger, Optional ByVal bForceKeyFrame As UInteger = 0, Optional ByVal nSrcTimeStamp As ULong = 0, Optional ByRef pDstTimeStamp_PTS As ULong = 0, Optional ByRef pDstTimeStamp_DTS As ULong = 0) As UInteger
 End Function
 ''' <summary>
 '''Summary of AMESDK_CODEC_ENCODE.
@@ -1002,7 +1002,7 @@ End Function
 '''Summary of AMESDK_NETWORK_GET_SESSION_NAME.
 ''' </summary>
 <DllImport("AMESDK.X64.DLL", EntryPoint:="AMESDK_NETWORK_GET_SESSION_NAME", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=true)> _
-Public Shared Function AMESDK_NETWORK_GET_SESSION_NAME(ByVal hDevHandle As UInteger, ByVal nStreamNumber As UInteger, ByRef ppszSessionName As Char()) As UInteger
+Public Shared Function AMESDK_NETWORK_GET_SESSION_NAME(ByVal hDevHandle As UInteger, ByVal nStreamNumber As UInteger, ByRef ppszSessionName As ULong) As UInteger
 End Function
 ''' <summary>
 '''Summary of AMESDK_NETWORK_GET_SESSION_NAME.
@@ -1092,7 +1092,7 @@ End Function
 '''Summary of AMESDK_NETWORK_GET_CUSTOM_PROPERTY.
 ''' </summary>
 <DllImport("AMESDK.X64.DLL", EntryPoint:="AMESDK_NETWORK_GET_CUSTOM_PROPERTY", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=true)> _
-Public Shared Function AMESDK_NETWORK_GET_CUSTOM_PROPERTY(ByVal hDevHandle As UInteger, ByVal pszProperty() As Char, ByRef ppszValue As Char()) As UInteger
+Public Shared Function AMESDK_NETWORK_GET_CUSTOM_PROPERTY(ByVal hDevHandle As UInteger, ByVal pszProperty() As Char, ByRef ppszValue As ULong) As UInteger
 End Function
 ''' <summary>
 '''Summary of AMESDK_NETWORK_GET_CUSTOM_PROPERTY.
@@ -1638,8 +1638,8 @@ End Function
 '''Summary of HELPER_FREE.
 ''' </summary>
 <DllImport("AMESDK.X64.DLL", EntryPoint:="HELPER_FREE", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=true)> _
-Public Shared Function HELPER_FREE(ByVal pMemoryBuffer As ULong) As Object
-End Function
+Public Shared Sub HELPER_FREE(ByVal pMemoryBuffer As ULong)
+End Sub
 ''' <summary>
 '''Summary of HELPER_MEMCPY.
 ''' </summary>

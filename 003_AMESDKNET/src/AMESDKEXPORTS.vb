@@ -229,7 +229,7 @@ Public Declare Function AMESDK_CAPTURE_DEVICE_ENUMERATION _
 ''' </summary>
 Public Declare Function AMESDK_SOUNDCARD_ENUMERATION _
      Lib "AMESDK.DLL" ( _
-     ByRef ppszSoundCardDevName As Char(), _
+     ByRef ppszSoundCardDevName As UInteger, _
      Optional ByVal bNext As UInteger = 0 _
      ) As UInteger
 
@@ -1420,7 +1420,9 @@ Public Declare Function AMESDK_CODEC_ENCODE _
      ByRef pDstStreamBufferSize As UInteger, _
      ByRef pIsKeyFrame As UInteger, _
      Optional ByVal bForceKeyFrame As UInteger = 0, _
-     Optional ByVal nSrcTimeStamp As UInt64 = 0 _
+     Optional ByVal nSrcTimeStamp As UInt64 = 0, _
+     Optional ByRef pDstTimeStamp_PTS As UInt64 = 0, _
+     Optional ByRef pDstTimeStamp_DTS As UInt64 = 0 _
      ) As UInteger
 
 ''' <summary>
@@ -1591,13 +1593,13 @@ Public Declare Function AMESDK_NETWORK_GET_AUDIO_STREAM_STATISTICS _
      ) As UInteger
 
 ''' <summary>
-''' There are Char() and AnsiBStr String overloads, as with AMESDK_SOUNDCARD_ENUMERATION.
+''' There are address and AnsiBStr String overloads, as with AMESDK_SOUNDCARD_ENUMERATION.
 ''' </summary>
 Public Declare Function AMESDK_NETWORK_GET_SESSION_NAME _
      Lib "AMESDK.DLL" ( _
      ByVal hDevHandle As UInteger, _
      ByVal nStreamNumber As UInteger, _
-     ByRef ppszSessionName As Char() _
+     ByRef ppszSessionName As UInteger _
      ) As UInteger
 
 Public Declare Function AMESDK_NETWORK_GET_SESSION_NAME _
@@ -1733,7 +1735,7 @@ Public Declare Function AMESDK_NETWORK_GET_CUSTOM_PROPERTY _
      Lib "AMESDK.DLL" ( _
      ByVal hDevHandle As UInteger, _
      ByVal pszProperty As Char(), _
-     ByRef ppszValue As Char() _
+     ByRef ppszValue As UInteger _
      ) As UInteger
 
 ''' <summary>
@@ -2561,7 +2563,7 @@ Public Declare Function HELPER_MALLOC _
     ByVal nSize As UInteger _
     ) As UInteger
 
-Public Declare Function HELPER_FREE _
+Public Declare Sub HELPER_FREE _
     Lib "AMESDK.DLL" ( _
     ByVal pMemoryBuffer As UInteger _
     )

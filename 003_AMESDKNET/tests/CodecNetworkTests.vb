@@ -36,9 +36,10 @@ Public Class CodecNetworkTests
         Assert.Equal(0UI, EXPORTS.AMESDK_CODEC_DECODE(handle, stream, size, key))
         Assert.Equal({(1234.0, right, 1UI, CType(5, Addr))}, Received)
 
-        Assert.Equal(0UI, EXPORTS.AMESDK_CODEC_ENCODE(handle, frame, RGB24, 4UI, 2UI, stream, size, key))
+        Dim timestamp, decodeTime As ULong
+        Assert.Equal(0UI, EXPORTS.AMESDK_CODEC_ENCODE(handle, frame, RGB24, 4UI, 2UI, stream, size, key, 0, 55UL, timestamp, decodeTime))
         Assert.Equal(Pixels, Decode(handle, stream, size))
-        Dim timestamp As ULong
+        Assert.Equal((55UL, 55UL), (timestamp, decodeTime))
         EXPORTS.AMESDK_SET_FORMAT(handle, RGB24, 4, 2, 24, 30.0)
         Assert.Equal(0UI, EXPORTS.AMESDK_CODEC_ENCODE(handle, frame, 24UI, stream, size, 99UL, timestamp))
         Assert.Equal(Pixels, Decode(handle, stream, size))
@@ -66,8 +67,9 @@ Public Class CodecNetworkTests
             EXPORTS.AMESDK_NETWORK_SET_STREAMING_FOLDER(server, "/srv/www", "live"),
             EXPORTS.AMESDK_NETWORK_SET_PID(server, 1, 2, 3, 256, 257, 258, 27, 15)})
         Assert.Equal(0UI, EXPORTS.AMESDK_NETWORK_SET_CALLBACK(server, join, leave, setProperty, getProperty, 42))
-        Dim sessionName As Char() = Nothing
+        Dim sessionName As Addr
         Assert.Equal(0UI, EXPORTS.AMESDK_NETWORK_GET_SESSION_NAME(server, 0UI, sessionName))
+        Assert.Equal("live", AnsiAt(sessionName))
 
         Assert.Equal(0UI, EXPORTS.AMESDK_NETWORK_SET_VIDEO_STREAM_BUFFER(server, 0, Frame(1, 2, 3), 3, 1, 0, 100UL))
         Assert.Equal(0UI, EXPORTS.AMESDK_NETWORK_SET_VIDEO_STREAM_BUFFER_EX(server, 0, Frame(4, 5), 2, 0, 0, 200UL, 200UL))
@@ -83,8 +85,9 @@ Public Class CodecNetworkTests
         Assert.Equal(0UI, EXPORTS.AMESDK_NETWORK_GET_AUDIO_STREAM_STATISTICS(server, 0, bytes, count, clients))
         Assert.Equal((3UI, 2UI, 1UI), (bytes, count, clients))
         Assert.Equal(0UI, EXPORTS.AMESDK_NETWORK_SET_CUSTOM_PROPERTY(client, "quality", "high"))
-        Dim value As Char() = Nothing
+        Dim value As Addr
         Assert.Equal(0UI, EXPORTS.AMESDK_NETWORK_GET_CUSTOM_PROPERTY(client, ("bitrate" & vbNullChar).ToCharArray(), value))
+        Assert.Equal("high", AnsiAt(value))
         Assert.Equal(0UI, EXPORTS.AMESDK_NETWORK_SET_CUSTOM_PROPERTY(server, "mode", "fast"))
 
         Assert.Equal(0UI, EXPORTS.AMESDK_RUN(client))

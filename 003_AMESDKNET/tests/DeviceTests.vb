@@ -34,9 +34,13 @@ Public Class DeviceTests
         Assert.Equal((2UI, 2UI, 0UI, 0UI), (videoSize, audioSize, vencSize, aencSize))
         Assert.Equal(0UI, EXPORTS.AMESDK_CAPTURE_DEVICE_ENUMERATION(video, videoSize, venc, vencSize, audio, audioSize, aenc, aencSize))
         Assert.Equal({"Cam One", "Cam Two"}, {AnsiAt(audio), AnsiAt(audio + 8UI)})
-        Dim soundCard As Char() = Nothing
-        Assert.Equal({0UI, 0UI, 1UI, 0UI}, {EXPORTS.AMESDK_SOUNDCARD_ENUMERATION(soundCard, 0), EXPORTS.AMESDK_SOUNDCARD_ENUMERATION(soundCard, 1),
-                                          EXPORTS.AMESDK_SOUNDCARD_ENUMERATION(soundCard, 1), EXPORTS.AMESDK_SOUNDCARD_ENUMERATION(soundCard, 0)})
+        Dim soundCard As Addr
+        Assert.Equal(0UI, EXPORTS.AMESDK_SOUNDCARD_ENUMERATION(soundCard, 0))
+        Assert.Equal("Speakers", AnsiAt(soundCard))
+        Assert.Equal(0UI, EXPORTS.AMESDK_SOUNDCARD_ENUMERATION(soundCard, 1))
+        Assert.Equal("Headset", AnsiAt(soundCard))
+        Assert.Equal({1UI, 0UI}, {EXPORTS.AMESDK_SOUNDCARD_ENUMERATION(soundCard, 1), EXPORTS.AMESDK_SOUNDCARD_ENUMERATION(soundCard, 0)})
+        Assert.Equal("Speakers", AnsiAt(soundCard))
     End Sub
 
     <Fact>
@@ -160,7 +164,7 @@ Public Class DeviceTests
         Assert.Equal(New Byte() {10, 20, 30, 0}, Read(destination, 4))
         Dim value As Integer = &H11223344
         Assert.Equal(&H44, Read(EXPORTS.HELPER_OBJPTR(value), 1)(0))
-        Assert.Null(EXPORTS.HELPER_FREE(source))
+        EXPORTS.HELPER_FREE(source)
         EXPORTS.HELPER_FREE(destination)
     End Sub
 
