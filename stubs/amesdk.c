@@ -154,7 +154,7 @@ static uint32_t pset(device_t *d, uint32_t kind, uint32_t sub, uint32_t prop, do
     return RS_OK;
 }
 
-/* ---- A1: devices ---- */
+/* ---- devices ---- */
 
 /* The i-th name of a ';'-separated environment list; returns the count when i < 0. */
 static int env_name(const char *var, int i, char *out, size_t cap)
@@ -234,7 +234,7 @@ API uint32_t AMESDK_SOUNDCARD_ENUMERATION(char **name, uint32_t next)
     LEAVE(RS_OK);
 }
 
-/* ---- A2: capture ---- */
+/* ---- capture ---- */
 
 static uint32_t create(const char *name, uint32_t num, uint32_t type, const slot_t *slots)
 {
@@ -455,7 +455,7 @@ API uint32_t AMESDK_DESTROY(uint32_t h)
     return RS_OK;
 }
 
-/* ---- A3: input and format ---- */
+/* ---- input and format ---- */
 
 #define GETTER(fn, field) API uint32_t fn(uint32_t h, uint32_t *out) { ENTER(h); *out = d->field; LEAVE(RS_OK); }
 #define SETTER(fn, field) API uint32_t fn(uint32_t h, uint32_t in) { ENTER(h); d->field = in; LEAVE(RS_OK); }
@@ -610,7 +610,7 @@ API uint32_t AMESDK_OTHER_REFRESH_DISPLAY_WINDOW(uint32_t h, uint32_t sub)
     LEAVE(RS_OK);
 }
 
-/* ---- A4: tuner and signal ---- */
+/* ---- tuner and signal ---- */
 
 GETTER(AMESDK_GET_BANDWIDTH, bandwidth)
 SETTER(AMESDK_SET_BANDWIDTH, bandwidth)
@@ -641,7 +641,7 @@ API uint32_t AMESDK_GET_FPS(uint32_t h, uint32_t *out, uint32_t sub)
     LEAVE(RS_OK);
 }
 
-/* ---- A5: device properties ---- */
+/* ---- device properties ---- */
 
 #define PROP_GET(fn, kind) API uint32_t fn(uint32_t h, uint32_t prop, uint32_t *out, uint32_t sub) \
     { ENTER(h); *out = (uint32_t)pget(d, kind, sub, prop); LEAVE(RS_OK); }
@@ -681,7 +681,7 @@ API uint32_t AMESDK_SET_CUSTOM_PROPERTY_EX(uint32_t h, uint32_t prop, ADDR value
     LEAVE(pbytes(d, K_CUSTOM_EX, 0, prop, P(value), nbytes) ? RS_OK : RS_GENERAL);
 }
 
-/* ---- A6: snapshots ---- */
+/* ---- snapshots ---- */
 
 /* Encodes the crop of a frame, scaled to the destination size, to the file and the stream buffer given. */
 static uint32_t snapshot(const uint8_t *frame, uint32_t cs, uint32_t w, uint32_t h, uint32_t cx, uint32_t cy,
@@ -760,7 +760,7 @@ API uint32_t AMESDK_OTHER_SNAPSHOT_JPG_EX_STREAM(uint32_t h, ADDR stream, uint32
                                                 uint32_t w, uint32_t hh, uint32_t bits, uint32_t quality, int async)
 FRAME_SNAPSHOT(0, 0, 0, 0, 0, 0, 1, quality, NULL, stream, stream_size)
 
-/* ---- A7: frame utilities ---- */
+/* ---- frame utilities ---- */
 
 /* Converts (and scales, when the sizes differ) a frame, mirrors it and sets the alpha byte when >= 0. */
 static uint32_t convert(uint32_t from, uint32_t to, uint32_t cxo, uint32_t cyo, uint32_t cwo, uint32_t cxe,
@@ -897,7 +897,7 @@ API uint32_t AMESDK_DI_DEINTERLACE(uint32_t h, ADDR frame, uint32_t size)
     LEAVE(RS_OK);
 }
 
-/* ---- A8: codec ---- */
+/* ---- codec ---- */
 
 /* The stand-in codec (not H.264): a header, then the cropped frame's bytes. */
 #define CODEC_MARKER 0x43445453u   /* "SDTC" */
@@ -1013,7 +1013,7 @@ API uint32_t AMESDK_CODEC_GET_LAYER_ID(ADDR stream, uint32_t len, uint32_t *laye
     return RS_OK;
 }
 
-/* ---- A9: network streaming, servers and clients meeting inside the process ---- */
+/* ---- network streaming, servers and clients meeting inside the process ---- */
 
 #define MAX_STREAMS 16
 #define QUEUE 64
@@ -1391,7 +1391,7 @@ API uint32_t AMESDK_NETWORK_GET_CUSTOM_PROPERTY(uint32_t h, const char *property
     LEAVE(n->value ? RS_OK : RS_GENERAL);
 }
 
-/* ---- A10 to A12: recordings ---- */
+/* ---- recordings ---- */
 
 /* The stand-in's own container: a header, then records (kind, track, timestamp, key flag, length, and
  * that many bytes). A sample's bytes start with its section (audio) or its section, motion, GPS and
@@ -1872,7 +1872,7 @@ static int file_samples(device_t *d, sample_t *out, int max)
     return 1;
 }
 
-/* ---- A12: managing recordings ---- */
+/* ---- managing recordings ---- */
 
 #pragma pack(push, 1)
 typedef struct {
@@ -2185,7 +2185,7 @@ API uint32_t AMESDK_MERGE_FLV_FILES(const char *front, const char *back, const c
     return rs;
 }
 
-/* ---- A13: on-screen display ---- */
+/* ---- on-screen display ---- */
 
 /* A blender holds numbered objects, each an RGBA picture at a position. Text is measured, not drawn. */
 typedef struct { uint32_t num; int x, y, transparent; img_t img; } osd_t;
@@ -2368,7 +2368,7 @@ API uint32_t AMESDK_OSD_SET_ALPHA_BLENDING(ADDR b, uint32_t cs, uint32_t fw, uin
     LEAVE(rs);
 }
 
-/* ---- A14: memory helpers ---- */
+/* ---- memory helpers ---- */
 
 API uint64_t HELPER_OBJPTR(void *obj) { return (uint64_t)(uintptr_t)obj; }
 API ADDR HELPER_MALLOC(uint32_t size) { return A(low_alloc(size)); }

@@ -6,7 +6,7 @@ Imports QCAP.NET.X86
 Public Class FlagsAndCallbacksTests
 
     <Fact>
-    Public Sub Q1_FlagsCombineAndEveryCallbackTypeCrossesAsAFunctionPointer()
+    Public Sub FlagsCombineAndEveryCallbackTypeCrossesAsAFunctionPointer()
         Assert.Equal(EXPORTS.BroadCastFlagEnum.QCAP_BROADCAST_FLAG_FULL, EXPORTS.BroadCastFlagEnum.QCAP_BROADCAST_FLAG_NETWORK Or EXPORTS.BroadCastFlagEnum.QCAP_BROADCAST_FLAG_ENCODE Or EXPORTS.BroadCastFlagEnum.QCAP_BROADCAST_FLAG_DISPLAY)
         Assert.Equal(&H10006UI, CUInt(EXPORTS.ReturnOfCallbackEnum.QCAP_RT_SKIP_DISPLAY Or EXPORTS.ReturnOfCallbackEnum.QCAP_RT_SKIP_RECORD_NUM_00))
         Assert.Equal(&H30002UI, CUInt(EXPORTS.ReturnOfCallbackEnum.QCAP_RT_SKIP_RECORD_NUM_00 Or EXPORTS.ReturnOfCallbackEnum.QCAP_RT_SKIP_RECORD_NUM_01))

@@ -1,6 +1,6 @@
 Imports Xunit
 
-''' <summary>Jobs A8 and A9: the stand-in codec and in-process streaming. Shared by 001 and 003.</summary>
+''' <summary>The stand-in codec and in-process streaming. Shared by 001 and 003.</summary>
 Public Class CodecNetworkTests
 
     Private Const RGB24 As UInteger = 0
@@ -22,7 +22,7 @@ Public Class CodecNetworkTests
     End Function
 
     <Fact>
-    Public Sub A8_FramesEncodedByEachFormComeBackByteForByte()
+    Public Sub FramesEncodedByEachFormComeBackByteForByte()
         Dim handle = EXPORTS.AMESDK_CREATE("Cam One", 0UI, 0UI, 0UI, OnBuffer, 5UI)
         Dim frame = Frames.Frame(Pixels)
         Dim stream As Addr, size, key, layer As UInteger
@@ -48,7 +48,7 @@ Public Class CodecNetworkTests
     End Sub
 
     <Fact>
-    Public Sub A9_AClientJoinsAServerInTheProcessAndReceivesItsQueuedBuffers()
+    Public Sub AClientJoinsAServerInTheProcessAndReceivesItsQueuedBuffers()
         Dim events As New List(Of String)
         Dim join As EXPORTS.PF_NETWORK_JOIN_SESSION_CALLBACK = Function(n, user, address, data) Log(events, $"join {n} {user} {address:X} {data}")
         Dim leave As EXPORTS.PF_NETWORK_LEAVE_SESSION_CALLBACK = Function(n, user, address, data) Log(events, $"leave {n} {user} {address:X} {data}")

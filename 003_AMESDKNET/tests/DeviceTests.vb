@@ -1,7 +1,7 @@
 Imports System.Threading
 Imports Xunit
 
-''' <summary>Jobs A1 to A5 and A14: find, open and run capture devices. Shared by 001 and 003.</summary>
+''' <summary>Find, open and run capture devices. Shared by 001 and 003.</summary>
 Public Class DeviceTests
 
     Private ReadOnly Frames As New List(Of (Time As Double, Address As Addr, Length As UInteger, Key As UInteger, User As Addr, First As Byte, Last As Byte))
@@ -25,7 +25,7 @@ Public Class DeviceTests
     End Function
 
     <Fact>
-    Public Sub A1_FindDevices()
+    Public Sub FindDevices()
         Environment.SetEnvironmentVariable("AMESDK_SOUNDCARDS", "Speakers;Headset")
         Assert.Equal(0UI, EXPORTS.AMESDK_SET_SYSTEM_CONFIGURATION(0))
         Dim video As Addr, videoSize As UInteger, venc As Addr, vencSize As UInteger, audio As Addr, audioSize As UInteger, aenc As Addr, aencSize As UInteger
@@ -44,7 +44,7 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub A2_CaptureDeliversFramesToTheCallbacks()
+    Public Sub CaptureDeliversFramesToTheCallbacks()
         Dim handle = EXPORTS.AMESDK_CREATE_EX("Cam Two", 1UI, 0UI, 0UI, Nothing, 0UI, 0UI, 0UI, 0UI, 0UI, OnFrame, 0UI, 0UI, 0UI, 55UI)
         Assert.Equal(0UI, EXPORTS.AMESDK_STEP(handle, 2))
         Assert.Equal({0.0, 1 / 30.0}, Frames.Select(Function(f) f.Time))
@@ -63,7 +63,7 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub A3_InputAndFormatSettingsAreKeptAndShapeTheFrames()
+    Public Sub InputAndFormatSettingsAreKeptAndShapeTheFrames()
         Dim handle = Open()
         Dim u1, u2, u3, u4, u5, u6, u7, u8, u9, u10, u11, u12, u13, u14, u15, u16, u17, u18, u19, u20, u21, u22, u23, u24, u25 As UInteger, fps As Double
         Assert.Equal(0UI, EXPORTS.AMESDK_AUTO_STANDARD_DETECTION(handle, u1))
@@ -113,7 +113,7 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub A4_TunerAndSignal()
+    Public Sub TunerAndSignal()
         Dim handle = Open()
         Dim other = Open("Cam Nine")
         Dim bandwidth, mode, frequency, present, absent, strength, quality, locked, signal, fps As UInteger
@@ -132,7 +132,7 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub A5_DevicePropertiesAreKeptPerPropertyAndSubChannel()
+    Public Sub DevicePropertiesAreKeptPerPropertyAndSubChannel()
         Dim handle = Open()
         Dim camera, unset, procamp, compression, custom As UInteger
         EXPORTS.AMESDK_SET_CAMERACONTROL_PROPERTY(handle, 3, 40, 1)
@@ -155,7 +155,7 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub A14_MemoryHelpers()
+    Public Sub MemoryHelpers()
         Dim source = EXPORTS.HELPER_MALLOC(4)
         Dim destination = EXPORTS.HELPER_MALLOC(4)
         Assert.True(source <> 0 AndAlso destination <> 0)

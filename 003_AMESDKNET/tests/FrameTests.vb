@@ -1,13 +1,13 @@
 Imports System.IO
 Imports Xunit
 
-''' <summary>Jobs A6 and A7: snapshots and frame utilities. Shared by 001 and 003.</summary>
+''' <summary>Snapshots and frame utilities. Shared by 001 and 003.</summary>
 Public Class FrameTests
 
     Private Const RGB24 As UInteger = 0, BGR24 As UInteger = 1, YUY2 As UInteger = &H32595559UI, YV12 As UInteger = &H32315659UI
 
     <Fact>
-    Public Sub A6_SnapshotsOfADeviceAndOfACallersFrame()
+    Public Sub SnapshotsOfADeviceAndOfACallersFrame()
         Dim folder = TempFolder()
         Dim handle = EXPORTS.AMESDK_CREATE("Cam One", 0UI, 0UI, 0UI, Nothing, 0UI)
         EXPORTS.AMESDK_SET_FORMAT(handle, YUY2, 64, 48, 16, 30.0)
@@ -40,7 +40,7 @@ Public Class FrameTests
     End Sub
 
     <Fact>
-    Public Sub A7_FramesAreConvertedResizedRotatedMeasuredAndDeinterlaced()
+    Public Sub FramesAreConvertedResizedRotatedMeasuredAndDeinterlaced()
         ' YUY2 2x2: white and black over a grey pair.
         Dim yuy2 = Frame(235, 128, 16, 128, 126, 128, 126, 128)
         Dim rgb = EXPORTS.HELPER_MALLOC(16)

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Xunit
 
-''' <summary>Job A13: on-screen display blended onto a caller's frame. Shared by 001 and 003.</summary>
+''' <summary>On-screen display blended onto a caller's frame. Shared by 001 and 003.</summary>
 Public Class OsdTests
 
     Private Const RGB24 As UInteger = 0
@@ -24,7 +24,7 @@ Public Class OsdTests
     End Function
 
     <Fact>
-    Public Sub A13_ObjectsArePaintedOntoTheFrameInNumberOrder()
+    Public Sub ObjectsArePaintedOntoTheFrameInNumberOrder()
         Dim osd = Blender()
         Dim width, height As UInteger
         Assert.Equal(0UI, EXPORTS.AMESDK_OSD_GET_TEXT_BOUNDARY(osd, 0, "Hello", "Sans", 0, 20, width, height))

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Runtime.InteropServices
 Imports Xunit
 
-''' <summary>Jobs A10, A11 and A12: record, play back and manage recordings. Shared by 001 and 003.</summary>
+''' <summary>Record, play back and manage recordings. Shared by 001 and 003.</summary>
 Public Class RecordingTests
 
     Private Const RGB24 As UInteger = 0
@@ -41,7 +41,7 @@ Public Class RecordingTests
     End Function
 
     <Fact>
-    Public Sub A10_RecordToAFile()
+    Public Sub RecordToAFile()
         Dim path = IO.Path.Combine(Folder, "a10.rec")
         Dim handle = Record("a10.rec", 1000, close:=False)
         Assert.Equal(0UI, EXPORTS.AMESDK_FILE_SET_VIDEO_STREAM_FORMAT_EX(handle, 1, RGB24, 1, 1, 24, 25.0, 0))
@@ -73,7 +73,7 @@ Public Class RecordingTests
     End Sub
 
     <Fact>
-    Public Sub A11_PlayARecordingBack()
+    Public Sub PlayARecordingBack()
         Record("a11.rec", 5000)
         Dim frames As New List(Of (Time As Double, Bytes As Byte()))
         Dim onFrame As EXPORTS.PF_BUFFER_CALLBACK = Function(t, p, n, k, u)
@@ -137,7 +137,7 @@ Public Class RecordingTests
     End Sub
 
     <Fact>
-    Public Sub A12_ManageRecordings()
+    Public Sub ManageRecordings()
         Record("one.rec", 1000)
         Record("two.rec", 2000)
         File.WriteAllText(Path.Combine(Folder, "notes.txt"), "not a recording")

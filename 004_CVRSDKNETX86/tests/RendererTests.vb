@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports Xunit
-''' <summary>Jobs C1, C2 and C3. Shared by 004 and 005; Part.vb beside each example holds what differs.</summary>
+''' <summary>Rendering video, overlays and snapshots. Shared by 004 and 005; Part.vb beside each example holds what differs.</summary>
 Public Class RendererTests
 
     Private Const RGB24 As UInt32 = 0
@@ -24,7 +24,7 @@ Public Class RendererTests
     End Function
 
     <Fact>
-    Public Sub C1_RenderVideoIntoAChannel()
+    Public Sub RenderVideoIntoAChannel()
         Dim renderer As Handle
         Dim channel = Render(renderer)
         Assert.Equal(0UI, EXPORTS.CVRSDK_RESIZE_CHANNEL_WINDOW(channel))
@@ -41,7 +41,7 @@ Public Class RendererTests
     End Sub
 
     <Fact>
-    Public Sub C2_OverlayIsLockedWrittenUnlockedAndShown()
+    Public Sub OverlayIsLockedWrittenUnlockedAndShown()
         Dim renderer As Handle
         Dim channel = Render(renderer)
         Dim overlay = EXPORTS.CVRSDK_CREATE_OVERLAY_BUFFER(channel, 2, 1)
@@ -59,7 +59,7 @@ Public Class RendererTests
     End Sub
 
     <Fact>
-    Public Sub C3_SnapshotsShowTheShownOverlaysByTheirAlpha()
+    Public Sub SnapshotsShowTheShownOverlaysByTheirAlpha()
         Dim renderer As Handle
         Dim channel = Render(renderer)
         Dim shown = EXPORTS.CVRSDK_CREATE_OVERLAY_BUFFER(channel, 2, 1), hidden = EXPORTS.CVRSDK_CREATE_OVERLAY_BUFFER(channel, 1, 1)
